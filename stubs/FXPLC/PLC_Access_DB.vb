@@ -23,6 +23,7 @@ Namespace FXPLC.A_04_数据库_Access_DB连接类
             Dim FileSet As DataSet = ReadFile()
             If Not FileSet.Tables.Contains(TableName) Then Throw New ArgumentException("数据库中没有这个表：" & TableName)
             Table_Inside = FileSet.Tables(TableName).Copy
+            Table_Inside.AcceptChanges() '读入的行与库中一致：未改动
             ds.Tables.Add(Table_Inside)
             bs.DataSource = Table_Inside
         End Sub

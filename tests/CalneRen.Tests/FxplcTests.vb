@@ -44,6 +44,42 @@ Public Class FxplcTests
         End Try
     End Sub
 
+    ''' <summary>TiaoPianWeiClass's start-up brings the offset table in the file to idx 1..n: rows above n go, missing ones come in.</summary>
+    <Fact>
+    Public Sub TiaoPianWei_Inition_TrimsAndFillsTheTableFile()
+        Dim DbPath As String = IO.Path.GetTempFileName()
+        Try
+            Dim Offsets As New DataTable("偏移表")
+            Offsets.Columns.Add("idx", GetType(Integer))
+            For Each Name As String In {"dx", "dy", "Angle"}
+                Offsets.Columns.Add(Name, GetType(Double))
+            Next
+            Offsets.Columns.Add("检测重贴", GetType(Boolean))
+            Offsets.Columns.Add("永久不贴", GetType(Boolean))
+            For Each Idx As Integer In {1, 2, 5}
+                Offsets.Rows.Add(Idx, 0.5 * Idx, 0, 0, False, Idx = 2)
+            Next
+            Dim FileSet As New DataSet
+            FileSet.Tables.Add(Offsets)
+            FileSet.WriteXml(DbPath, XmlWriteMode.WriteSchema)
+
+            Using F As New Form, Grid As New DataGridView, GridLinShi As New DataGridView
+                F.Controls.AddRange({Grid, GridLinShi})
+                F.Show()
+                Dim TiaoPianWei As New RepairCoordOffset.TiaoPianWeiClass
+                TiaoPianWei.SetNewPram(New PLC_Access_DB(DbPath, "SELECT * FROM 偏移表", "", ""), Grid, GridLinShi, Nothing, False)
+                Dim EorrOut As String = ""
+                Assert.True(TiaoPianWei.ReadRepairCoordFromDB_JustUseChangProNO_Inition(3, EorrOut), EorrOut)
+                Assert.Equal(1.0, TiaoPianWei.RePairCoordResult(2).OffsetValue.X)
+                Assert.True(TiaoPianWei.RePairCoordResult(2).IsSetNotPaste)
+            End Using
+            Dim Saved As New PLC_Access_DB(DbPath, "SELECT * FROM 偏移表", "", "")
+            Assert.Equal({1, 2, 3}, Saved.Table_Inside.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("idx"))).OrderBy(Function(i) i))
+        Finally
+            IO.File.Delete(DbPath)
+        End Try
+    End Sub
+
     ''' <summary>TableBuChangBiao_Fast's opening of the table and IsDbOK (grid walk and row pass on X_ok), with its calls;
     ''' to become New TableBuChangBiao_Fast(DbPath, TableName, DenChaShuLeiIs.Pram_OK).IsDbOK once that file builds.</summary>
     Private Function IsDbOK(DbPath As String) As Boolean
