@@ -59,6 +59,17 @@ Partial Public Module Coord_T_Coord
         Private DownCCD_Axis_now1 As Coord_XY        ' ccd当前点坐标1（机械走到的位置，拍摄后的位置）
         Private DownCCD_Old_2 As Coord_XY           ' Old机械坐标点2，，（机械走到到，然后拍照）
         Private DownCCD_Axis_now2 As Coord_XY        ' ccd当前点坐标2（机械走到的位置，拍摄后的位置）
+
+        ' The down camera stands still and sees the head carry the part, so its axis readings
+        ' are kept as given (the up camera moves itself and negates them).
+        Public Sub DownCCD_1SetPram1(ByVal DownCCD_Old_1in As Coord_XY, ByVal DownCCD_Axis_now1in As Coord_XY)
+            DownCCD_Old_1 = DownCCD_Old_1in
+            DownCCD_Axis_now1 = DownCCD_Axis_now1in
+        End Sub
+        Public Sub DownCCD_2SetPram2(ByVal DownCCD_Old_2in As Coord_XY, ByVal DownCCD_Axis_now2in As Coord_XY)
+            DownCCD_Old_2 = DownCCD_Old_2in
+            DownCCD_Axis_now2 = DownCCD_Axis_now2in
+        End Sub
 #End Region
 
 #Region "--------------------ChangCoord_T_M-----把M坐标下到点转换到T(CcdNow)坐标下 "
@@ -161,7 +172,7 @@ Partial Public Module Coord_T_Coord
         ''' Shared, so points set through any instance are seen by every instance. Slots 0 to 5 are
         ''' used.
         ''' </summary>
-        Private Shared CenterOfCirclePoint() As Coord_XY  '作为中间参数用的！
+        Private Shared CenterOfCirclePoint(5) As Coord_XY  '作为中间参数用的！
 
         Public Shared Sub SetCenterOfCirclePoint(ByVal Indext_0_5 As Integer, ByVal CoordPoint As Coord_XY)
             ' Out-of-range indexes show a message and change nothing.
