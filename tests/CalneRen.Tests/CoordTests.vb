@@ -59,7 +59,7 @@ Public Class CoordTests
 
     <Fact>
     Public Sub CenterOfCircle_FromSixPoints()
-        Dim pts = {New Coord_XY(8, 4), New Coord_XY(3, 9), New Coord_XY(-2, 4), New Coord_XY(3, -1), New Coord_XY(6, 8), New Coord_XY(0, 0)}
+        Dim pts = {New Coord_XY(8, 4), New Coord_XY(3, 9), New Coord_XY(-2, 4), New Coord_XY(6, 8), New Coord_XY(0, 8), New Coord_XY(7, 7)}
         For i = 0 To 5
             HC_MachineSystemTwoCCD.SetCenterOfCirclePoint(i, pts(i))
         Next
@@ -80,6 +80,109 @@ Public Class CoordTests
         Near(0.000001, 126, m.X, -12, m.Y)
         s.GetPasteTpRecordInTno(m, mDir, New Coord_XY(120, 30), tno)
         Near(0.000001, 1, tno.X, 2, tno.Y, 30, tno.A)
+    End Sub
+
+    ' The head part point: Old (5, 0) with C at 10°; the suction centre is the origin, so turning
+    ' 90° brings it to (0, 5).
+    <Fact>
+    Public Sub JustCAD_TnoOld_GivesAxisTargetRatioAndBackSee()
+        Dim r As New MathResultHc
+        ' Repair X 0.1001 is divided by the ratio 1.001 (0.1) and CAD (20.1, 0) maps to M
+        ' (110 + 20.1 * 1.001, -10); CAD 90° against the part's 0° is a 90° turn.
+        Sys().GetPasteAxisCoord_JustCAD_TnoOld(TnoMarks(0), TnoMarks(1), New PastePointWL(20, 0, 90), New RepairCoord(0.1001, 0, 0),
+                                               New CCDResultTP(5, 0, 0, 10), HC_MachineSystemBackSeeMod.BackSee_FpcCentorWithRepair, r)
+        With r.CCDPasteAxisCoordToGo
+            Near(0.000001, 430.1201, .CoordABS_X, 15, .CoordABS_Y, 100, .CoordABS_Deg)
+        End With
+        Near(0.000001, 1.001, r.OutBigSmall_TwoMarkCheLiangChuCAD_BiLi, 0.04, r.OutBigSmall_TwoMarkCheLiangJianCAD_mm, 40.04, r.OutBigSmall_TwoMarkCheLiangLong_mm,
+             130.1201, r.PastePointAfterRepairY0_M.X, 120.1201, r.BackSeeAxisCoord.X, 30, r.BackSeeAxisCoord.Y)
+    End Sub
+
+    <Fact>
+    Public Sub PtoP_WithoutMark_TnoOld_GivesAxisTargetAndBothBackSees()
+        Dim go As New AxisPastePointToGo, fpc As Coord_XY = Nothing, head As Coord_XY = Nothing, p As Coord_XY = Nothing, pDir As Coord_XY = Nothing
+        ' Paste point Tno (0, 0) at -90° from axis (120, 30) is T (0, 0) at 0°; repair X 1 along it
+        ' gives M (131, -10) at 0°. The part (5, 0) at -90° turns 90°.
+        Sys().GetPasteAxisCoord_PtoP_WithoutMark_TnoOld(New PtP_PastePointCCD(New Coord_XY(120, 30), New Coord_XYA(0, 0, -Math.PI / 2)), New RepairCoord(1, 0, 0),
+                                                        New CCDResultTP(5, 0, -Math.PI / 2, 10), go, fpc, p, pDir, head)
+        ' Head centre at X 431 is M (131, 0), table at Y 15: Y0 point (131, -15).
+        Near(0.000001, 431, go.CoordABS_X, 15, go.CoordABS_Y, 100, go.CoordABS_Deg, 131, p.X, -10, p.Y, 121, fpc.X, 30, fpc.Y, 121, head.X, 35, head.Y)
+    End Sub
+
+    <Fact>
+    Public Sub PtoP_WithMark_TnoOld_PastesOnMeasuredPoint()
+        Dim r As New MathResultHc
+        ' Measured paste point Tno (0, 0) from axis (120, 30) is M (130, -10); through the marks and
+        ' back it stays there.
+        Sys().GetPasteAxisCoord_PtoP_WithMark_TnoOld(TnoMarks(0), TnoMarks(1), New PastePointWL(0, 0, 90), New RepairCoord, New CCDResultTP(5, 0, 0, 10),
+                                                     New PtP_PastePointCCD(New Coord_XY(120, 30), New Coord_XYA(0, 0, 0)), HC_MachineSystemBackSeeMod.BackSee_HeadCentorWithRepair, r)
+        With r.CCDPasteAxisCoordToGo
+            Near(0.000001, 430, .CoordABS_X, 15, .CoordABS_Y, 100, .CoordABS_Deg, 120, r.BackSeeAxisCoord.X, 35, r.BackSeeAxisCoord.Y)
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub BackSee_T_M_AddsBothRepairsScaledByRatio()
+        Dim bs As Coord_XY = Nothing, bili, mm As Double
+        Dim tm = Marks(New Coord_XY(0.04, 0))
+        ' Repairs (0.1001, 0) + (0, 0.2002) over 1.001 put CAD (20.1, 0.2) at M (130.1201, -9.7998).
+        Sys().GetPastePointBackSeeCoord_T_M(tm(0), tm(1), New PastePointWL(20, 0, 0), New RepairCoord(0.1001, 0, 0), New RepairCoord(0, 0.2002, 0), bs, bili, mm)
+        Near(0.000001, 120.1201, bs.X, 29.7998, bs.Y, 1.001, bili, 0.04, mm)
+    End Sub
+
+    <Fact>
+    Public Sub TwoMarkLongEorr_Tno_GivesDifferenceAndRatio()
+        Dim bili, cad, m As Double
+        Dim d = Sys().GetTwoMarkLongEorr_AbsMM_Tno(TnoMarks(0), TnoMarks(1), bili, cad, m)
+        Near(0.000001, 0.04, d, 1.001, bili, 40, cad, 40.04, m)
+    End Sub
+
+    <Fact>
+    Public Sub GetGotoCenterCoord_TakesTheSmallerTurn()
+        Dim err As Boolean, msg As String = "", x, c As Double
+        ' Head centre at X 300 is the origin; point (3, 4) reaches the origin by moving X -5 and
+        ' turning -53.1301° (the other root turns 126.87°).
+        Sys().GetGotoCenterCoord(New CCDResultTP_WithAxisX(3, 4, 10, 300), err, msg, x, c)
+        Assert.False(err)
+        Near(0.000001, 295, x, -43.1301, c)
+    End Sub
+
+    <Fact>
+    Public Sub TwoAndFourPointsToOne()
+        Dim s = Sys(), err As Boolean, msg As String = ""
+        ' At X 310 and C 90°, CCD (x, y) is (y, 10 - x) at the trigger with C 0.
+        Dim two As New CCDResultTP_TwoToOne
+        s.GetCcdTwoPointToOnePointInTrig_Head(New CCDResultTP_WithAxisX(5, 0, 90, 310), New CCDResultTP_WithAxisX(5, 10, 90, 310), True, err, msg, two)
+        Assert.False(err)
+        Near(0.000001, 0, two.CCD_X, 5, two.CCD_Y, 0, two.CCD_A_Reg, 10, two.TwoPointInHead_CheLiangLong)
+        ' P1..P4 at (0, 0), (0, 2), (4, 0), (4, 2): centre (2, 1), P1->P3 and P2->P4 along 0°.
+        Dim four As New CCDResultTP_4ToOne
+        s.GetCcd4PointToOnePointInTrig_Head(New CCDResultTP_WithAxisX(10, 0, 90, 310), New CCDResultTP_WithAxisX(8, 0, 90, 310),
+                                            New CCDResultTP_WithAxisX(10, 4, 90, 310), New CCDResultTP_WithAxisX(8, 4, 90, 310), err, msg, four)
+        Assert.False(err)
+        Near(0.000001, 2, four.CCD_X, 1, four.CCD_Y, 0, four.CCD_A_Reg, 4, four.TwoPointInHead_CheLiangLongP13, 4, four.TwoPointInHead_CheLiangLongP24)
+    End Sub
+
+    <Fact>
+    Public Sub LaserCvlCoord_2Point_ABS_GivesCutterTriggersAndHandTable()
+        Dim cvlX, startY, len, m1X, m1C, m2X, m2C, fd, handX As Double, err As Boolean, msg As String = ""
+        ' Laser (x, y) is M (100 + x, 50 - y). S1/S2 midpoint (175, 60): cutter X 475, start Y -60.
+        ' M1/M2 become (115, 25)/(235, 25), 65 from the head centre (175, 0): X 365/235, turns
+        ' +-22.6199° (atan 25/60) on top of C 5. Hand-table S2 lies 150 left of S2: one warning.
+        Answering(Sub() Sys().GetLaserCvlCoord_2Point_ABS(New Coord_XY(0, 0), New Coord_XY(150, -20), New Coord_XY(15, -35), New Coord_XY(135, -35), New Coord_XY(0, -20), 5, False,
+                                                          cvlX, startY, len, m1X, m1C, m2X, m2C, fd, handX, err, msg))
+        Assert.Single(Messages)
+        Assert.False(err)
+        Near(0.000001, 475, cvlX, -60, startY, 20, len, 365, m1X, 27.6199, m1C, 235, m2X, -17.6199, m2C, -60, fd, 325, handX)
+    End Sub
+
+    <Fact>
+    Public Sub GetP1P2P3P4_FromLine_GivesCornersAndCentre()
+        Dim g As New GetP1P2P3P4_FromLine, pts() As Coord_XY = Nothing, c As New Coord_XYA
+        g.GetLine_RegionPoins(New Coord_XY(0, 0), New Coord_XY(10, 0), 5, pts)
+        Near(0.02, 0, pts(0).X, 5, pts(0).Y, 10, pts(1).X, 5, pts(1).Y, 10, pts(2).X, -5, pts(2).Y, 0, pts(3).X, -5, pts(3).Y)
+        g.GetLine_RegionPoins(New Coord_XY(0, 0), New Coord_XY(10, 0), 5, c)
+        Near(0.1, 5, c.X, 0, c.Y, 0, c.A)
     End Sub
 
 End Class
