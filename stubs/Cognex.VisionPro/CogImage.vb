@@ -138,6 +138,15 @@ Namespace Cognex.VisionPro
             Return bmp
         End Function
 
+        ''' <summary>Writes the pixels to an image file in the format its extension names (BMP when unknown).</summary>
+        Friend Sub Save(path As String)
+            Dim ext = IO.Path.GetExtension(path).ToLowerInvariant()
+            Dim fmt = If(ext = ".png", ImageFormat.Png, If(ext = ".jpg" OrElse ext = ".jpeg", ImageFormat.Jpeg, If(ext.StartsWith(".tif"), ImageFormat.Tiff, ImageFormat.Bmp)))
+            Using b = ToBitmap()
+                b.Save(path, fmt)
+            End Using
+        End Sub
+
         ''' <summary>The grey plane (luminance for colour images).</summary>
         Friend Function Grey() As Byte()
             If Planes.Length = 1 Then Return Planes(0)
