@@ -47,4 +47,129 @@ Public Class CognexPart1Tests
         Assert.Contains("箭头坐标:(500.000 ，500.000)", disp.InteractiveGraphics(i).TipText)
     End Sub
 
+    <Fact>
+    Public Sub PinTuZhenLei_PlacesMarkWithCrossAndLabel()
+        Dim disp As New CogRecordDisplay With {.Size = New Size(400, 200), .Image = GreyImage(200, 100)}
+        Dim marks As New ArrayList
+        For i = 0 To 5
+            marks.Add(New C_PinTu.HC_CogCircle(i, "Mark", disp) With {.Visible = False})
+        Next
+        Dim p As New C_PinTu.PinTuZhenLei(disp, marks, "Mark")
+        Assert.Equal("添加一个Mark点", disp.ContextMenuStrip.Items(1).Text)
+        Assert.Contains(disp.ContextMenuStrip.Items.Cast(Of ToolStripItem)(), Function(it) it.Text = "1、鼠标指针【可框选多个点】")
+        p.AddNewPointMark(New Coord_T_Coord.Coord_XY(30, 40))
+        Dim c As C_PinTu.HC_CogCircle = marks(1)
+        Assert.True(c.Visible)
+        For Each g In {"圆Mark1", "十字架Mark1", "文字Mark1"}
+            Assert.NotEqual(-1, disp.InteractiveGraphics.FindItem(g, Cognex.VisionPro.Display.CogDisplayZOrderConstants.Back))
+        Next
+        c.CenterX = 60
+        Assert.Equal(60.0, c.cross.X)
+        Assert.Equal("中心坐标:(60 ,40)", c.TipText)
+    End Sub
+
+    <Fact>
+    Public Sub Vpp_ToolGroupSavedAndLoadedBack()
+        Dim path = IO.Path.GetTempFileName()
+        Dim grp As New Cognex.VisionPro.ToolGroup.CogToolGroup
+        grp.Tools("Affine") = New Cognex.VisionPro.ImageProcessing.CogAffineTransformTool With {.Region = New CogRectangleAffine With {.CenterX = 12}}
+        SaveCogObjectToVPP(grp, path)
+        Dim back = HC_Cog_CreateToolGroup_From_VPP_ToolGroup(path)
+        Assert.Equal(12.0, DirectCast(HC_Cog_CreateCogTool_From_ToolGroup(back, "Affine"), Cognex.VisionPro.ImageProcessing.CogAffineTransformTool).Region.CenterX)
+        IO.File.WriteAllText(path, "not a vision file")
+        Answering(Sub() back = HC_Cog_CreateToolGroup_From_VPP_ToolGroup(path))
+        Assert.Null(back)
+        Assert.Single(Messages)
+        IO.File.Delete(path)
+    End Sub
+
+    <Fact>
+    Public Sub Camera_AcquisitionFromVppRaisesComplete()
+        Dim vpp = IO.Path.GetTempFileName(), bmp = IO.Path.GetTempFileName() & ".bmp"
+        GreyImage(8, 6).ToBitmap().Save(bmp)
+        SaveCogObjectToVPP(New CogFileAcqFifo With {.ImageFileName = bmp}, vpp)
+        Dim cam As New CogFunction.HC_CogGetImage(vpp)
+        cam.StartGetImage()
+        Assert.True(cam.GetImageFinish)
+        Assert.Equal(6, DirectCast(cam.mAcqFifo, CogFileAcqFifo).Image.Height)
+        IO.File.Delete(vpp)
+        IO.File.Delete(bmp)
+    End Sub
+
+    <Fact>
+    Public Sub ImageFile_SavedAndReadBack()
+        Dim path = IO.Path.GetTempFileName() & ".bmp"
+        HC_SaveCogImageTo_File(GreyImage(20, 10, New Point(7, 3)), path)
+        Dim img = HC_CCOG_GetOnePictureFromPath(path, True)
+        Assert.Equal(New Point(7, 3), BrightPixels(img).Single())
+        Assert.Equal(20, img.Width)
+        Answering(Sub() img = HC_CCOG_GetOnePictureFromPath(path & ".missing"))
+        Assert.Null(img)
+        IO.File.Delete(path)
+    End Sub
+
+    <Fact>
+    Public Sub RotaAndMoveImgae_MovesAndTurnsTheSpot()
+        Dim img = GreyImage(101, 81, New Point(70, 40))
+        Dim err = ""
+        Dim moved = New AffineTransformImage().RotaAndMoveImgae(img, New PointF(50.5, 40.5), 0, 10, 5, err)
+        Assert.Equal(New Point(80, 45), BrightPixels(moved).Single())
+        ' turning the region by 90 degrees about the image centre turns the content back by 90 degrees
+        moved = New AffineTransformImage().RotaAndMoveImgae(img, New PointF(50.5, 40.5), 90, 0, 0, err)
+        Assert.Equal(New Point(50, 20), BrightPixels(moved).Single())
+        Assert.Equal("", err)
+    End Sub
+
+    <Fact>
+    Public Sub AffineTransformPMA_Image_CentresOnThePose()
+        Dim img = GreyImage(101, 81, New Point(60, 30), New Point(60, 40))
+        Dim err = ""
+        Dim cut = New AffineTransformImage().AffineTransformPMA_Image(img, 60.5, 30.5, Math.PI / 2, 1, err)
+        Assert.Equal("", err)
+        Assert.Equal({New Point(50, 40), New Point(60, 40)}, BrightPixels(cut).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub FlipRotate_TurnsAndFlipsAndReportsBadOperation()
+        Dim f As New CogOneImageFlipRotate_Hc
+        Dim img = GreyImage(4, 3, New Point(0, 0))
+        Dim err = "x"
+        Dim turned = f.GetFlipRotateImage(img, Cognex.VisionPro.ImageProcessing.CogIPOneImageFlipRotateOperationConstants.Rotate90, err)
+        Assert.Equal(New Point(2, 0), BrightPixels(turned).Single())
+        Assert.Equal(4, turned.Height)
+        Assert.Equal("", err)
+        Assert.Equal(New Point(3, 0), BrightPixels(f.GetFlipRotateImage(img, Cognex.VisionPro.ImageProcessing.CogIPOneImageFlipRotateOperationConstants.Flip)).Single())
+        f.GetFlipRotateImage(img, CType(9, Cognex.VisionPro.ImageProcessing.CogIPOneImageFlipRotateOperationConstants), err)
+        Assert.NotEqual("", err)
+    End Sub
+
+    <Fact>
+    Public Sub PingTu_StitchesTilesInPlace()
+        Dim tool As New PingTuTool
+        For x = 1 To 2
+            For y = 1 To 2
+                tool.AddImage(New PingTuImage(GreyImage(10, 8, New Point(x, y + 2)).ToBitmap(), x, y))
+            Next
+        Next
+        Dim big = tool.PingTu(Cognex.VisionPro.ImageProcessing.CogIPOneImageFlipRotateOperationConstants.None)
+        Assert.Equal(New Size(20, 16), New Size(big.Width, big.Height))
+        ' tile (X, Y) starts at ((X - 1) * 10, (2 - Y) * 8): Y = 1 is the bottom row
+        Assert.Equal({New Point(1, 11), New Point(12, 11), New Point(1, 4), New Point(12, 4)}.OrderBy(Function(p) p.Y * 100 + p.X), BrightPixels(big))
+    End Sub
+
+    <Fact>
+    Public Sub PointToPoint_MapsOkOntoNgAndBack()
+        Dim toNg = Function(p As Coord_T_Coord.Coord_XY) New Coord_T_Coord.Coord_XY(2 * p.X + 0.5 * p.Y + 3, -0.3 * p.X + 1.5 * p.Y - 4)
+        Dim ok = {New Coord_T_Coord.Coord_XY(0, 0), New Coord_T_Coord.Coord_XY(10, 0), New Coord_T_Coord.Coord_XY(10, 10), New Coord_T_Coord.Coord_XY(0, 10)}
+        Dim ng = ok.Select(toNg).ToArray()
+        Dim p2p As New PointToPointHC(ng(0), ng(1), ng(2), ng(3), ok(0), ok(1), ok(2), ok(3))
+        For Each p In ok.Concat({New Coord_T_Coord.Coord_XY(4, 7)})
+            Dim n = p2p.GetNG_FromOK(p), back = p2p.GetOK_FromNG(n)
+            Assert.Equal(toNg(p).X, n.X, 9)
+            Assert.Equal(toNg(p).Y, n.Y, 9)
+            Assert.Equal(p.X, back.X, 9)
+            Assert.Equal(p.Y, back.Y, 9)
+        Next
+    End Sub
+
 End Class
