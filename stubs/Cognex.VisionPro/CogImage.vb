@@ -141,7 +141,7 @@ Namespace Cognex.VisionPro
         ''' <summary>Writes the pixels to an image file in the format its extension names (BMP when unknown).</summary>
         Friend Sub Save(path As String)
             Dim ext = IO.Path.GetExtension(path).ToLowerInvariant()
-            Dim fmt = If(ext = ".png", ImageFormat.Png, If(ext = ".jpg" OrElse ext = ".jpeg", ImageFormat.Jpeg, If(ext.StartsWith(".tif"), ImageFormat.Tiff, ImageFormat.Bmp)))
+            Dim fmt = If(ext = ".png", ImageFormat.Png, If(ext = ".jpg" OrElse ext = ".jpeg", ImageFormat.Jpeg, ImageFormat.Bmp))
             Using b = ToBitmap()
                 b.Save(path, fmt)
             End Using
