@@ -259,6 +259,7 @@ Partial Public Module Coord_T_Coord
 
             newform.TextMT_AB_X.Text = ChangCoord_M_T.Get_A
             newform.TextMT_AB_Y.Text = ChangCoord_M_T.Get_B
+            newform.HC_CCD_System5Fuction = Me
             newform.Show()
         End Sub
         '新增算法start  吸热台时候顶站那边用的是负角度
