@@ -152,26 +152,45 @@ Namespace Cognex.VisionPro.PMAlign
         End Sub
     End Class
 
+    ''' <summary>A closed outline given by its points (found pattern, search region).</summary>
+    <Serializable>
+    Friend Class CogPMAlignOutline
+        Inherits CogShape
+        Private pts As PointF()
+        Friend Sub New(pts As PointF())
+            Me.pts = pts
+        End Sub
+        Friend Overrides Function Outline() As PointF()
+            Return pts
+        End Function
+        Friend Overrides Sub MoveBy(dx As Double, dy As Double)
+            pts = pts.Select(Function(p) New PointF(CSng(p.X + dx), CSng(p.Y + dy))).ToArray()
+            Raise(SfGeometry)
+        End Sub
+    End Class
+
     ''' <summary>One match.</summary>
     <Serializable>
     Public Class CogPMAlignResult
-        Friend Pose As CogTransform2DLinear, Match, Search As PointF()
-        Friend Space As String
+        Private ReadOnly pose As CogTransform2DLinear, match, search As PointF(), space As String, axis As Double
         Public ReadOnly Property Score As Double
 
-        Friend Sub New(score As Double, pose As CogTransform2DLinear, match As PointF(), search As PointF(), space As String)
-            _Score = score : Me.Pose = pose : Me.Match = match : Me.Search = search : Me.Space = space
+        Friend Sub New(score As Double, pose As CogTransform2DLinear, match As PointF(), search As PointF(), space As String, axis As Double)
+            _Score = score : Me.pose = pose : Me.match = match : Me.search = search : Me.space = space : Me.axis = axis
         End Sub
 
         ''' <summary>Where the pattern's Origin lies in the input image's selected space (Rotation in radians).</summary>
         Public Function GetPose() As CogTransform2DLinear
-            Return New CogTransform2DLinear().Compose(Pose)
+            Return New CogTransform2DLinear().Compose(pose)
         End Function
 
         ''' <summary>The found pattern's outline, origin and axes (and the search region) in the input image's selected space; ParentFromChildTransform starts as identity.</summary>
         Public Function CreateResultGraphics(constants As CogPMAlignResultGraphicConstants) As CogCompositeShape
-            Dim c As New CogCompositeShape With {.SelectedSpaceName = Space}
-            ' TODO
+            Dim c As New CogCompositeShape With {.SelectedSpaceName = space}, ax = PatternModel.Axes(pose, axis, space)
+            If (constants And CogPMAlignResultGraphicConstants.MatchRegion) <> 0 Then c.Shapes.Add(New CogPMAlignOutline(match))
+            If (constants And CogPMAlignResultGraphicConstants.SearchRegion) <> 0 AndAlso search IsNot Nothing Then c.Shapes.Add(New CogPMAlignOutline(search) With {.Color = CogColorConstants.Blue})
+            If (constants And CogPMAlignResultGraphicConstants.CoordinateAxes) <> 0 Then c.Shapes.AddRange(ax.Skip(1))
+            If (constants And CogPMAlignResultGraphicConstants.Origin) <> 0 Then c.Shapes.Add(ax(0))
             Return c
         End Function
     End Class
@@ -192,12 +211,180 @@ Namespace Cognex.VisionPro.PMAlign
         End Property
     End Class
 
-    ''' <summary>The trained template (friend only).</summary>
+    ''' <summary>
+    ''' The trained template: per pyramid level (level l averages 2^l x 2^l pixels) the trained pixels' offsets from the
+    ''' pattern centre C and their grey values, normalised to mean 0 and sum of squares 1.
+    ''' </summary>
     <Serializable>
     Friend Class PatternModel
+        Friend Cx, Cy, HalfMin, Size As Double
+        Friend Outline As PointF() ' the train region in train-image pixels
+        Private ReadOnly dx, dy, v As New List(Of Single())
+
         Friend Sub New(img As CogImageBase, mask As CogImage8Grey, region As CogShape)
-            ' TODO
+            Dim w = img.W, h = img.H
+            If mask IsNot Nothing AndAlso (mask.W <> w OrElse mask.H <> h) Then Throw New ArgumentException("TrainImageMask must have the size of TrainImage.")
+            Outline = If(region Is Nothing, {New PointF(0, 0), New PointF(w, 0), New PointF(w, h), New PointF(0, h)}, MapAll(img.Tree.GetTransform("#", region.SelectedSpaceName), region.Outline()))
+            Dim g = img.Grey().Select(Function(b) CSng(b)).ToArray(), care(w * h - 1) As Single
+            Dim x0 = w, y0 = h, x1 = -1, y1 = -1
+            For y = 0 To h - 1
+                For x = 0 To w - 1
+                    If (mask Is Nothing OrElse mask.Planes(0)(y * w + x) <> 0) AndAlso InPoly(Outline, x + 0.5, y + 0.5) Then
+                        care(y * w + x) = 1
+                        x0 = Math.Min(x0, x) : x1 = Math.Max(x1, x) : y0 = Math.Min(y0, y) : y1 = Math.Max(y1, y)
+                    End If
+                Next
+            Next
+            If x1 < 0 Then Throw New InvalidOperationException("The train region holds no pixel to train.")
+            Cx = (x0 + x1 + 1) / 2 : Cy = (y0 + y1 + 1) / 2
+            HalfMin = Math.Min(x1 - x0 + 1, y1 - y0 + 1) / 2 : Size = Math.Max(x1 - x0 + 1, y1 - y0 + 1)
+            Dim l = 0
+            Do
+                Dim f = 1 << l, px, py, pv As New List(Of Single)
+                For y = 0 To h - 1
+                    For x = 0 To w - 1
+                        If care(y * w + x) >= 0.5 Then px.Add(CSng(x + 0.5 - Cx / f)) : py.Add(CSng(y + 0.5 - Cy / f)) : pv.Add(g(y * w + x))
+                    Next
+                Next
+                Dim m = pv.Average(), n = Math.Sqrt(pv.Sum(Function(q) (q - m) ^ 2))
+                If n < 0.001 OrElse pv.Count < 4 Then
+                    If l = 0 Then Throw New InvalidOperationException("The train region has no contrast.")
+                    Exit Do
+                End If
+                dx.Add(px.ToArray()) : dy.Add(py.ToArray()) : v.Add(pv.Select(Function(q) CSng((q - m) / n)).ToArray())
+                If HalfMin * 2 / f < 16 OrElse l = 5 Then Exit Do
+                g = Down(g, w, h) : care = Down(care, w, h) : w \= 2 : h \= 2 : l += 1
+            Loop
         End Sub
+
+        ''' <summary>The origin marker and the X and Y axes (len long) of the frame t, in space.</summary>
+        Friend Shared Function Axes(t As CogTransform2DLinear, len As Double, space As String) As CogShape()
+            Dim x0, y0, x1, y1, x2, y2 As Double
+            t.MapPoint(0, 0, x0, y0) : t.MapPoint(len, 0, x1, y1) : t.MapPoint(0, len, x2, y2)
+            Return {New CogPointMarker With {.X = x0, .Y = y0, .SelectedSpaceName = space},
+                New CogLineSegment With {.StartX = x0, .StartY = y0, .EndX = x1, .EndY = y1, .EndPointAdornment = CogLineSegmentAdornmentConstants.PointArrow, .SelectedSpaceName = space},
+                New CogLineSegment With {.StartX = x0, .StartY = y0, .EndX = x2, .EndY = y2, .EndPointAdornment = CogLineSegmentAdornmentConstants.PointArrow, .SelectedSpaceName = space}}
+        End Function
+
+        Friend Shared Function MapAll(t As CogTransform2DLinear, pts As PointF()) As PointF()
+            Return pts.Select(Function(p) CogShape.MapF(t, p.X, p.Y)).ToArray()
+        End Function
+
+        ''' <summary>Even-odd test of a point against a closed outline.</summary>
+        Friend Shared Function InPoly(pts As PointF(), x As Double, y As Double) As Boolean
+            Dim inside = False
+            For i = 0 To pts.Length - 1
+                Dim a = pts(i), b = pts((i + 1) Mod pts.Length)
+                If (a.Y > y) <> (b.Y > y) AndAlso x < a.X + (y - a.Y) * (b.X - a.X) / (b.Y - a.Y) Then inside = Not inside
+            Next
+            Return inside
+        End Function
+
+        ''' <summary>Halves an image by averaging 2 x 2 pixels.</summary>
+        Private Shared Function Down(a As Single(), w As Integer, h As Integer) As Single()
+            Dim w2 = w \ 2, h2 = h \ 2, r(Math.Max(w2 * h2 - 1, 0)) As Single
+            For y = 0 To h2 - 1
+                For x = 0 To w2 - 1
+                    Dim o = 2 * y * w + 2 * x
+                    r(y * w2 + x) = (a(o) + a(o + 1) + a(o + w) + a(o + w + 1)) / 4
+                Next
+            Next
+            Return r
+        End Function
+
+        ''' <summary>Correlation of the level-l template with its centre at (x, y), turned by a (bilinear samples); -1 when it leaves the image.</summary>
+        Private Function Score(l As Integer, im As Single(), w As Integer, h As Integer, x As Double, y As Double, a As Double) As Double
+            Dim c = Math.Cos(a), s = Math.Sin(a), ex = dx(l), ey = dy(l), ev = v(l), n = ev.Length
+            Dim si, sii, siv As Double
+            For k = 0 To n - 1
+                Dim px = x + c * ex(k) - s * ey(k) - 0.5, py = y + s * ex(k) + c * ey(k) - 0.5
+                If px < 0 OrElse py < 0 OrElse px > w - 1 OrElse py > h - 1 Then Return -1
+                Dim ix = Math.Min(CInt(Math.Floor(px)), w - 2), iy = Math.Min(CInt(Math.Floor(py)), h - 2), fx = px - ix, fy = py - iy, o = iy * w + ix
+                Dim q = (im(o) * (1 - fx) + im(o + 1) * fx) * (1 - fy) + (im(o + w) * (1 - fx) + im(o + w + 1) * fx) * fy
+                si += q : sii += q * q : siv += q * ev(k)
+            Next
+            Dim d = sii - si * si / n
+            Return If(d < 0.000001, 0, siv / Math.Sqrt(d))
+        End Function
+
+        ''' <summary>Moves (x, y, a) to the best neighbour (steps sp, sa) until none is better; returns the score.</summary>
+        Private Function Climb(l As Integer, im As Single(), w As Integer, h As Integer, ByRef x As Double, ByRef y As Double, ByRef a As Double, sp As Double, sa As Double, lo As Double, hi As Double) As Double
+            Dim best = Score(l, im, w, h, x, y, a)
+            For it = 1 To 10
+                Dim bx = x, by = y, ba = a
+                For ka = If(sa > 0, -1, 0) To If(sa > 0, 1, 0)
+                    Dim na = a + ka * sa
+                    If na < lo - 0.000001 OrElse na > hi + 0.000001 Then Continue For
+                    For kx = -1 To 1
+                        For ky = -1 To 1
+                            Dim sc = Score(l, im, w, h, x + kx * sp, y + ky * sp, na)
+                            If sc > best Then best = sc : bx = x + kx * sp : by = y + ky * sp : ba = na
+                        Next
+                    Next
+                Next
+                If bx = x AndAlso by = y AndAlso ba = a Then Exit For
+                x = bx : y = by : a = ba
+            Next
+            Return best
+        End Function
+
+        ''' <summary>
+        ''' Matches as {score, x, y, angle}: the pattern centre C lands at (x, y) of the input's pixels, turned by angle.
+        ''' Exhaustive at the coarsest level (best angle per place, local maxima), then climbed level by level.
+        ''' </summary>
+        Friend Function Find(input As CogImageBase, region As PointF(), p As CogPMAlignRunParams) As List(Of Double())
+            Dim top = dx.Count - 1, lo = Math.Min(p.ZoneAngle.Low, p.ZoneAngle.High), hi = Math.Max(p.ZoneAngle.Low, p.ZoneAngle.High)
+            Dim ims As New List(Of Single()) From {input.Grey().Select(Function(b) CSng(b)).ToArray()}, ws As New List(Of Integer) From {input.W}, hs As New List(Of Integer) From {input.H}
+            For l = 1 To top
+                ims.Add(Down(ims(l - 1), ws(l - 1), hs(l - 1))) : ws.Add(ws(l - 1) \ 2) : hs.Add(hs(l - 1) \ 2)
+            Next
+            Dim found As New List(Of Double())
+            Dim f = 1 << top, w = ws(top), h = hs(top), im = ims(top), ox = Cx / f, oy = Cy / f
+            If w < 2 OrElse h < 2 Then Return found
+            Dim angStep = Function(l As Integer) If(hi - lo < 0.000001, 0, 1 / Math.Max(1, dx(l).Select(Function(q, k) Math.Sqrt(q * q + dy(l)(k) ^ 2)).Max()))
+            Dim sa = angStep(top), na = If(sa = 0, 1, CInt(Math.Ceiling((hi - lo) / sa)) + 1)
+            Dim i0 = CInt(Math.Ceiling(-ox)), j0 = CInt(Math.Ceiling(-oy)), ni = CInt(Math.Floor(w - ox)) - i0 + 1, nj = CInt(Math.Floor(h - oy)) - j0 + 1
+            If ni < 1 OrElse nj < 1 Then Return found
+            Dim best(ni * nj - 1) As Double, ang(ni * nj - 1) As Double
+            For k = 0 To best.Length - 1
+                best(k) = If(region Is Nothing OrElse InPoly(region, (ox + i0 + k Mod ni) * f, (oy + j0 + k \ ni) * f), -2, -3)
+            Next
+            For ia = 0 To na - 1
+                Dim a = If(na = 1, lo, lo + (hi - lo) * ia / (na - 1))
+                For k = 0 To best.Length - 1
+                    If best(k) = -3 Then Continue For
+                    Dim sc = Score(top, im, w, h, ox + i0 + k Mod ni, oy + j0 + k \ ni, a)
+                    If sc > best(k) Then best(k) = sc : ang(k) = a
+                Next
+            Next
+            ' local maxima of the coarse map, best first, a few per wanted result
+            Dim isPeak = Function(k As Integer)
+                             Dim i = k Mod ni, j = k \ ni
+                             If best(k) <= 0 Then Return False
+                             For dj = -1 To 1
+                                 For di = -1 To 1
+                                     If i + di >= 0 AndAlso i + di < ni AndAlso j + dj >= 0 AndAlso j + dj < nj AndAlso best((j + dj) * ni + i + di) > best(k) Then Return False
+                                 Next
+                             Next
+                             Return True
+                         End Function
+            For Each k In Enumerable.Range(0, best.Length).Where(isPeak).OrderByDescending(Function(q) best(q)).Take(3 * Math.Max(1, p.ApproximateNumberToFind) + 5).ToList()
+                Dim x = ox + i0 + k Mod ni, y = oy + j0 + k \ ni, a = ang(k), sc = best(k)
+                For l = top - 1 To 0 Step -1
+                    x *= 2 : y *= 2
+                    sc = Climb(l, ims(l), ws(l), hs(l), x, y, a, 1, angStep(l), lo, hi)
+                Next
+                For Each d In {0.5, 0.25, 0.125}
+                    sc = Climb(0, ims(0), ws(0), hs(0), x, y, a, d, angStep(0) * d, lo, hi)
+                Next
+                If sc >= p.AcceptThreshold AndAlso (region Is Nothing OrElse InPoly(region, x, y)) Then found.Add({Math.Min(sc, 1), x, y, a})
+            Next
+            Dim kept As New List(Of Double()) ' best first, without repeats of one place
+            For Each r In found.OrderByDescending(Function(q) q(0))
+                If kept.Count < Math.Max(1, p.ApproximateNumberToFind) AndAlso Not kept.Any(Function(q) (q(1) - r(1)) ^ 2 + (q(2) - r(2)) ^ 2 < HalfMin ^ 2) Then kept.Add(r)
+            Next
+            Return kept
+        End Function
     End Class
 
     ''' <summary>
@@ -279,7 +466,17 @@ Namespace Cognex.VisionPro.PMAlign
             Try
                 If input Is Nothing Then Throw New InvalidOperationException("No input image.")
                 If Not pat.Trained Then Throw New InvalidOperationException("The pattern is not trained.")
-                _Results = New CogPMAlignResults ' TODO
+                Dim img = DirectCast(input, CogImageBase), m = pat.Model, sel = input.SelectedSpaceName
+                Dim region = If(SearchRegion Is Nothing, Nothing, PatternModel.MapAll(img.Tree.GetTransform("#", SearchRegion.SelectedSpaceName), SearchRegion.Outline()))
+                Dim search = If(SearchRegion Is Nothing, Nothing, PatternModel.MapAll(img.Tree.GetTransform(sel, SearchRegion.SelectedSpaceName), SearchRegion.Outline()))
+                Dim originInTrain = DirectCast(pat.TrainImage.GetTransform("#", pat.TrainImage.SelectedSpaceName), CogTransform2DLinear).Compose(pat.Origin)
+                Dim res As New CogPMAlignResults
+                For Each r In m.Find(img, region, RunParams)
+                    Dim c = Math.Cos(r(3)), s = Math.Sin(r(3)) ' train pixels -> input pixels, then -> input's selected space
+                    Dim match = img.Tree.GetTransform(sel, "#").Compose(CogTransform2DLinear.FromMatrix(c, -s, s, c, r(1) - c * m.Cx + s * m.Cy, r(2) - s * m.Cx - c * m.Cy))
+                    res.Items.Add(New CogPMAlignResult(r(0), match.Compose(originInTrain), PatternModel.MapAll(match, m.Outline), search, sel, m.Size / 4))
+                Next
+                _Results = res
                 RunStatus.Result = CogToolResultConstants.Accept
                 RunStatus.Message = ""
             Catch ex As Exception
@@ -291,8 +488,10 @@ Namespace Cognex.VisionPro.PMAlign
 
         ''' <summary>The train image's record: TrainRegion and the pattern origin's axes, as CurrentRecordEnable says.</summary>
         Public Function CreateCurrentRecord() As ICogRecord
-            Dim r As New Implementation.CogRecord
-            ' TODO
+            Dim r As New Implementation.CogRecord, ti = pat.TrainImage
+            If ti Is Nothing Then Return r
+            If (CurrentRecordEnable And CogPMAlignCurrentRecordConstants.TrainRegion) <> 0 AndAlso pat.TrainRegion IsNot Nothing Then r.Shapes.Add(pat.TrainRegion)
+            If (CurrentRecordEnable And CogPMAlignCurrentRecordConstants.PatternOrigin) <> 0 Then r.Shapes.AddRange(PatternModel.Axes(pat.Origin, If(pat.Trained, pat.Model.Size, Math.Min(ti.Width, ti.Height)) / 4, ti.SelectedSpaceName))
             Return r
         End Function
 
@@ -301,7 +500,7 @@ Namespace Cognex.VisionPro.PMAlign
             Dim r As New Implementation.CogRecord
             If _Results Is Nothing OrElse (LastRunRecordEnable And CogPMAlignLastRunRecordConstants.ResultGraphics) = 0 Then Return r
             For Each res In _Results.Items
-                r.Shapes.Add(res.CreateResultGraphics(CType(82, CogPMAlignResultGraphicConstants)))
+                r.Shapes.Add(res.CreateResultGraphics(CogPMAlignResultGraphicConstants.MatchRegion Or CogPMAlignResultGraphicConstants.CoordinateAxes Or CogPMAlignResultGraphicConstants.Origin))
             Next
             Return r
         End Function
