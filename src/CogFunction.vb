@@ -619,6 +619,7 @@ Public Module CogFunction
         ''' Starts True so a caller waiting on it is not blocked before the first acquisition.
         ''' </summary>
         Public GetImageFinish As Boolean = True  '用于判断是否获取图片完毕，用于判断相机获取瓶颈
+        Public Event GetImage_ed As Finish_GetImageEvent '获取图片完成，交出图片
         ''' <summary>
         ''' 初始化获取,获取相机的句柄内容，从VPP文件
         ''' </summary>
@@ -659,6 +660,7 @@ Public Module CogFunction
         ''' <param name="e"> Cognex.VisionPro.CogCompleteEventArgs</param>
         Private Sub Fifo_GetImageFinish(ByVal sender As Object, ByVal e As Cognex.VisionPro.CogCompleteEventArgs)
             GetImageFinish = True
+            RaiseEvent GetImage_ed(e.Image)
         End Sub
         ''' <summary>
         '''  不要保存到VPP文件,相机获取方案，会写保存图片，搞不好要的ｖｐｐ文件要破坏，一次读
@@ -674,6 +676,7 @@ Public Module CogFunction
                 ' Flush discards acquisitions still pending in the fifo and images not yet
                 ' collected from it.
                 mAcqFifo.Flush()
+                mAcqFifo.StartAcquire()
             Catch e As Exception
                 System.Windows.Forms.MessageBox.Show(e.Message)  '空白提示错误
             End Try

@@ -78,34 +78,40 @@ Namespace Cognex.VisionPro
 
     Public Class CogCompleteEventArgs
         Inherits EventArgs
+        ''' <summary>The image the finished acquisition took.</summary>
+        Public Property Image As ICogImage
     End Class
 
-    ''' <summary>A camera: an acquisition ends with Complete.</summary>
+    ''' <summary>A camera: Flush drops what waits in it; StartAcquire takes an image and ends with Complete.</summary>
     Public Interface ICogAcqFifo
         Sub Flush()
+        Sub StartAcquire()
         Event Complete(sender As Object, e As CogCompleteEventArgs)
     End Interface
 
     ''' <summary>
     ''' Camera stand-in (a device can't be had here): it is stored in a .vpp like a tool and names an image file;
-    ''' each acquisition (Flush) reads that file into Image and raises Complete.
+    ''' each acquisition reads that file and hands it over with Complete. Nothing waits in it for Flush to drop.
     ''' </summary>
     <Serializable>
     Public Class CogFileAcqFifo
         Implements ICogTool, ICogAcqFifo
 
         Public Property ImageFileName As String
-        Public ReadOnly Property Image As ICogImage
 
         <NonSerialized> Public Event Complete(sender As Object, e As CogCompleteEventArgs) Implements ICogAcqFifo.Complete
 
         Public Sub Flush() Implements ICogAcqFifo.Flush
+        End Sub
+
+        Public Sub StartAcquire() Implements ICogAcqFifo.StartAcquire
+            Dim e As New CogCompleteEventArgs
             Using t As New ImageFile.CogImageFileTool
                 t.Operator.Open(ImageFileName, ImageFile.CogImageFileModeConstants.Read)
                 t.Run()
-                _Image = t.OutputImage
+                e.Image = t.OutputImage
             End Using
-            RaiseEvent Complete(Me, New CogCompleteEventArgs)
+            RaiseEvent Complete(Me, e)
         End Sub
     End Class
 

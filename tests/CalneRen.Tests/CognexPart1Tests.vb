@@ -84,14 +84,15 @@ Public Class CognexPart1Tests
     End Sub
 
     <Fact>
-    Public Sub Camera_AcquisitionFromVppRaisesComplete()
+    Public Sub Camera_StartedGrabHandsOverTheImage()
         Dim vpp = IO.Path.GetTempFileName(), bmp = IO.Path.GetTempFileName() & ".bmp"
         GreyImage(8, 6).ToBitmap().Save(bmp)
         SaveCogObjectToVPP(New CogFileAcqFifo With {.ImageFileName = bmp}, vpp)
-        Dim cam As New CogFunction.HC_CogGetImage(vpp)
+        Dim cam As New CogFunction.HC_CogGetImage(vpp), got As ICogImage = Nothing
+        AddHandler cam.GetImage_ed, Sub(img) got = img
         cam.StartGetImage()
         Assert.True(cam.GetImageFinish)
-        Assert.Equal(6, DirectCast(cam.mAcqFifo, CogFileAcqFifo).Image.Height)
+        Assert.Equal(6, got.Height)
         IO.File.Delete(vpp)
         IO.File.Delete(bmp)
     End Sub
