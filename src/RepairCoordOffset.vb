@@ -1,4 +1,4 @@
-Module RepairCoordOffset
+Public Module RepairCoordOffset
 
  
 #Region "弹框-预留"

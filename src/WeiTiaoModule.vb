@@ -97,6 +97,7 @@ Public Module WeiTiaoModule
                 AddHandler FormOffsetControl_Object.btRight.Click, AddressOf Me.btRight_Click
                 AddHandler FormOffsetControl_Object.bt_DRL.Click, AddressOf Me.bt_DRL_Click
                 AddHandler FormOffsetControl_Object.bt_DLR.Click, AddressOf Me.bt_DLR_Click
+                AddHandler FormOffsetControl_Object.btHide.Click, AddressOf FormOffsetControl_Object.Hide
             End If
             Inition_All()
         End Sub

@@ -189,7 +189,7 @@ Namespace Cognex.VisionPro.CalibFix
     <Serializable>
     Public Class CogCalibNPointToNPoint
         ' uncalibrated X, Y, raw-calibrated X, Y
-        Private ReadOnly pts As Double()() = {New Double() {}, New Double() {}, New Double() {}, New Double() {}}
+        Friend ReadOnly pts As Double()() = {New Double() {}, New Double() {}, New Double() {}, New Double() {}}
         Private fitted As CogTransform2DLinear
         Public Property DOFsToCompute As CogNPointToNPointDOFConstants = CogNPointToNPointDOFConstants.All
 

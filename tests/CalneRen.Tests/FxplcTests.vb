@@ -7,20 +7,8 @@ Public Class FxplcTests
     ''' <summary>The grid table round trip through PLC_Access_DB's file: deletions, new rows and edits each reach IsDbOK.</summary>
     <Fact>
     Public Sub AccessDb_GridTableRoundTrip_IsDbOK()
-        Dim DbPath As String = IO.Path.GetTempFileName()
+        Dim DbPath As String = TablesTests.GridTableFile(1)
         Try
-            Dim Grid As New DataTable(TableName)
-            For Each Name As String In {"行号", "列号", "X_ok", "Y_ok", "X_NG", "Y_NG"}
-                Grid.Columns.Add(Name, If(Name.EndsWith("号"), GetType(Integer), GetType(Double)))
-            Next
-            For R As Integer = 1 To 3
-                For C As Integer = 1 To 3
-                    Grid.Rows.Add(R, C, 100 + 5 * (C - 1), 50 + 4 * (R - 1), 100 + 5 * (C - 1), 50 + 4 * (R - 1))
-                Next
-            Next
-            Dim FileSet As New DataSet
-            FileSet.Tables.Add(Grid)
-            FileSet.WriteXml(DbPath, XmlWriteMode.WriteSchema)
             Assert.True(IsDbOK(DbPath))
 
             Dim Db As New PLC_Access_DB(DbPath, "SELECT * FROM " & TableName, "TableBuChangBiao_Fast", "")
@@ -80,27 +68,10 @@ Public Class FxplcTests
         End Try
     End Sub
 
-    ''' <summary>TableBuChangBiao_Fast's opening of the table and IsDbOK (grid walk and row pass on X_ok), with its calls;
-    ''' to become New TableBuChangBiao_Fast(DbPath, TableName, DenChaShuLeiIs.Pram_OK).IsDbOK once that file builds.</summary>
     Private Function IsDbOK(DbPath As String) As Boolean
-        Dim Db As New PLC_Access_DB(DbPath, "SELECT * FROM " & TableName, "TableBuChangBiao_Fast", "")
-        Dim RowNumMax As Double = Db.GetMaxValue("行号"), LeiNumMax As Double = Db.GetMaxValue("列号")
-        Dim StepX As Double = Db.ReadOneCell("行号", 2, "列号", 2, "X_ok") - Db.ReadOneCell("行号", 1, "列号", 1, "X_ok")
-        Dim Walk As New FXPLC.Get2DPoint(CInt(RowNumMax), CInt(LeiNumMax))
-        Do Until Walk.IsFinish
-            Dim Pcs As Point = Walk.GetCurrentPcs_GetPcsBeforeAdd
-            If Not Db.IsCanFindThisRow("行号", Pcs.X, "列号", Pcs.Y) Then Return False
-            Walk.AddOne_GetPcsBeforeAdd()
-        Loop
-        Dim Counts As Integer, First As DataRow = Db.Table_Inside.NewRow, Other As DataRow = Db.Table_Inside.NewRow
-        For R As Integer = 1 To RowNumMax
-            Db.GetTheFindRow("行号", R, "列号", "1", Counts, First)
-            For C As Integer = 2 To LeiNumMax
-                Db.GetTheFindRow("行号", R, "列号", C, Counts, Other)
-                If Counts <> 1 OrElse First("X_ok") + (C - 1) * StepX <> Other("X_ok") Then Return False
-            Next
-        Next
-        Return True
+        Dim Ok As Boolean
+        Answering(Sub() Ok = New TableBuChangBiao_Fast(DbPath, TableName, DenChaShuLeiIs.Pram_OK).IsDbOK())
+        Return Ok
     End Function
 
 End Class
