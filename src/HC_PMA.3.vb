@@ -58,6 +58,9 @@ Partial Public Class HC_PMA
     End Sub
 
     Public WithEvents CogPMAlignPattern_Object As CogPMAlignPattern
+    ' Links the pattern's train region to the region fields; issue 8 fills it.
+    Private Sub SetCogPMAlignPattern(ByVal Pattern As CogPMAlignPattern)
+    End Sub
     Private Sub HC_PMA_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' A failed licence check disposes the control and stops Load, so no displays or measure
         ' lines are set up.

@@ -38,12 +38,6 @@ Partial Public Class HC_PMA
 
 
 #Region "测试图像上显示框框的设置"
-    Private Enum DrawTypeEnumInside As Integer
-        CogCircle = 0
-        CogRectangleAffine = 1
-        CogRectangle = 2 '是一个任意方向的矩形。
-        UnKnow = 3
-    End Enum
 
 
 #End Region

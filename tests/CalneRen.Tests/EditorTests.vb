@@ -1,0 +1,142 @@
+Imports System.Reflection
+Imports CalneRen
+Imports Cognex.VisionPro
+Imports Cognex.VisionPro.PMAlign
+
+Public Class EditorTests
+
+    ''' <summary>200 x 150, dark grey with a white L whose corner is at (40, 35).</summary>
+    Private Shared Function Picture() As CogImage8Grey
+        Using b As New Bitmap(200, 150), g = Graphics.FromImage(b)
+            g.Clear(Color.FromArgb(60, 60, 60))
+            g.FillRectangle(Brushes.White, 40, 35, 40, 10)
+            g.FillRectangle(Brushes.White, 40, 35, 10, 30)
+            Return New CogImage8Grey(b)
+        End Using
+    End Function
+
+    Private Shared Sub Raise(c As Control, what As String, e As EventArgs)
+        c.GetType().GetMethod(what, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {e})
+    End Sub
+
+    ''' <summary>A left-button mouse event on the display at (x, y) of the image space sp.</summary>
+    Private Shared Sub MouseAt(d As CogDisplayBase, what As String, x As Double, y As Double, Optional sp As String = ".")
+        Dim sx, sy As Double
+        d.GetTransform("*", sp).MapPoint(x, y, sx, sy)
+        Raise(d, what, New MouseEventArgs(MouseButtons.Left, 1, CInt(sx), CInt(sy), 0))
+    End Sub
+
+    ''' <summary>Runs show, which opens f as a dialog, and act once f is up; act ends the dialog (else f is closed).</summary>
+    Private Shared Sub InDialog(f As Form, show As Action, act As Action)
+        Dim err As Exception = Nothing, h As EventHandler = Nothing
+        h = Sub()
+                If Not f.Visible Then Return
+                RemoveHandler f.VisibleChanged, h
+                f.BeginInvoke(Sub()
+                                  Try
+                                      act()
+                                  Catch ex As Exception
+                                      err = ex
+                                      f.Close()
+                                  End Try
+                              End Sub)
+            End Sub
+        AddHandler f.VisibleChanged, h
+        show()
+        If err IsNot Nothing Then Throw err
+    End Sub
+
+    <Fact>
+    Public Sub Form3PointToRect_RectangleAndCircleFromThreePoints()
+        Dim f As New Form3PointToRect, d = f.CogRecord3PointToRect
+        InDialog(f, Sub() f.ShowForm_King(Picture()), Sub()
+                                                          MouseAt(d, "OnMouseDown", 40, 50)
+                                                          MouseAt(d, "OnMouseDown", 140, 50)
+                                                          MouseAt(d, "OnMouseMove", 140, 60)
+                                                          MouseAt(d, "OnMouseDown", 140, 60)
+                                                          f.btSetOK.PerformClick()
+                                                      End Sub)
+        Assert.Equal(1, f.DrawResult_0AllNG_1RectOK_2CircleOK)
+        With f.CogRectangleAffine_Object
+            Assert.Equal(90, .CenterX, 0)
+            Assert.Equal(65, .CenterY, 0)
+            Assert.Equal(100, .SideXLength, 0)
+            Assert.Equal(30, .SideYLength, 0)
+        End With
+        InDialog(f, Sub() f.ShowForm_King(Picture()), Sub()
+                                                          f.rb3pointDrawCircle.Checked = True
+                                                          MouseAt(d, "OnMouseDown", 60, 75)
+                                                          MouseAt(d, "OnMouseDown", 100, 35)
+                                                          MouseAt(d, "OnMouseMove", 140, 75)
+                                                          MouseAt(d, "OnMouseDown", 140, 75)
+                                                          f.btSetOK.PerformClick()
+                                                      End Sub)
+        Assert.Equal(2, f.DrawResult_0AllNG_1RectOK_2CircleOK)
+        Assert.Equal(100, f.CogCircle_Object.CenterX, 0)
+        Assert.Equal(75, f.CogCircle_Object.CenterY, 0)
+        Assert.Equal(40, f.CogCircle_Object.Radius, 0)
+    End Sub
+
+    <Fact>
+    Public Sub FormTrainImageMask_WritesBrushAndShapeIntoPatternMask()
+        Dim t As New CogPMAlignTool, f As New FormTrainImageMask
+        t.Pattern.TrainImage = Picture()
+        InDialog(f, Sub() f.InitionAndShowDialog(t), Sub()
+                                                         MouseAt(f.CogDisp_InForm, "OnMouseDown", 20.5, 20.5, "#")
+                                                         DirectCast(f.CogToolStripTemp.ToolPaletteToolButtons(1), ToolStripItem).PerformClick()
+                                                         Dim r As CogRectangleAffine = f.cogDisp.InteractiveGraphics(1)
+                                                         r.CenterX = 120
+                                                         r.CenterY = 100
+                                                         r.SideXLength = 40
+                                                         r.SideYLength = 20
+                                                         f.Close()
+                                                     End Sub)
+        Using m = t.Pattern.TrainImageMask.ToBitmap()
+            Assert.Equal({0, 0, 0, 255, 255}, {m.GetPixel(20, 20), m.GetPixel(35, 5), m.GetPixel(120, 100), m.GetPixel(60, 100), m.GetPixel(120, 115)}.Select(Function(p) CInt(p.R)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HC_PMA_SubjectShowsImagesAndRunsTool_MovedControlsDriveIt()
+        Dim img = Picture(), t As New CogPMAlignTool With {.InputImage = img}
+        t.Pattern.TrainImage = img
+        t.Pattern.TrainRegion = New CogRectangleAffine With {.CenterX = 60, .CenterY = 50, .SideXLength = 50, .SideYLength = 40}
+        t.Pattern.Train()
+        Dim c As New HC_PMA
+        Answering(Sub() c.MovePMA_ToPanel(c.PMA_Inside))
+        Assert.Empty(Messages)
+        c.Subject(t)
+        Assert.Same(img, c.CogRecordDisplayInput.Image)
+        Assert.Same(img, c.CogDisplayTrain.Image)
+        Assert.Equal(1, t.Results.Count)
+        Assert.Equal(1, DirectCast(c.grdPMAlignResults.Parent.Controls("grdResults"), DataGridView).Rows.Count)
+        c.numAcceptThresholdIn.Value = 0.8D
+        c.ComboBoxRegionSearch.SelectedIndex = 4
+        c.mComboBoxTrainFiel.SelectedIndex = 0
+        Assert.False(t.Pattern.Trained)
+        Raise(c.btnTrainIn, "OnClick", EventArgs.Empty)
+        Assert.True(t.Pattern.Trained)
+        Assert.IsType(Of CogCircle)(t.Pattern.TrainRegion)
+        Assert.Equal(100, DirectCast(t.SearchRegion, CogRectangleAffine).CenterX)
+        Assert.Equal(0.8, t.RunParams.AcceptThreshold)
+        Assert.Equal(2, CInt(t.RunParams.RunAlgorithm))
+    End Sub
+
+    <Fact>
+    Public Sub HC_PMA_Load_WithoutLicenceDisposesAndMovesNothing()
+        Dim c As New HC_PMA
+        Raise(c, "OnLoad", EventArgs.Empty)
+        Assert.True(c.IsDisposed)
+        Assert.Null(c.PMA_Inside)
+        Assert.Null(c.btnTrainIn)
+    End Sub
+
+    <Fact>
+    Public Sub CogDisplay_ContextMenuStrip_WithoutLicenceLeavesMenuAlone()
+        Dim d As New CogRecordDisplay, texts = d.ContextMenuStrip.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text).ToList()
+        Dim m As New DisplayContrlSub.CogDisplay_ContextMenuStrip(d, True)
+        Assert.Equal(texts, d.ContextMenuStrip.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+        Assert.All(d.ContextMenuStrip.Items.Cast(Of ToolStripItem), Sub(i) Assert.True(i.Available))
+    End Sub
+
+End Class
