@@ -58,8 +58,18 @@ Partial Public Class HC_PMA
     End Sub
 
     Public WithEvents CogPMAlignPattern_Object As CogPMAlignPattern
-    ' Links the pattern's train region to the region fields; issue 8 fills it.
+    ''' <summary>
+    ''' Points the region field of the train region's shape at it (the other two become Nothing) and sets DrawTypeInside.
+    ''' The pattern's Changed calls it again, so a region made by the region combo is joined too.
+    ''' </summary>
     Private Sub SetCogPMAlignPattern(ByVal Pattern As CogPMAlignPattern)
+        CogCircle_Object = TryCast(Pattern.TrainRegion, CogCircle)
+        CogRectangle_Object = TryCast(Pattern.TrainRegion, CogRectangle)
+        CogRectangleAffine_Object = TryCast(Pattern.TrainRegion, CogRectangleAffine)
+        DrawTypeInside = If(CogCircle_Object IsNot Nothing, DrawTypeEnumInside.circle, If(CogRectangleAffine_Object IsNot Nothing, DrawTypeEnumInside.region, DrawTypeEnumInside.UnKnow))
+    End Sub
+    Private Sub CogPMAlignPattern_Object_Changed(ByVal sender As Object, ByVal e As Cognex.VisionPro.CogChangedEventArgs) Handles CogPMAlignPattern_Object.Changed
+        SetCogPMAlignPattern(CogPMAlignPattern_Object)
     End Sub
     Private Sub HC_PMA_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' A failed licence check disposes the control and stops Load, so no displays or measure

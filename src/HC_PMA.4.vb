@@ -412,6 +412,22 @@ Partial Public Class HC_PMA
         Return Nothing
     End Function
     ''' <summary>
+    ''' 用新图重新训练模板, step 1: the input image becomes the train image and the origin moves to where the current
+    ''' pattern is found in it (the first result). Steps 2 (mask, SetTrainMask) and 3 (train) follow.
+    ''' </summary>
+    Private Sub btTrainAgain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btTrainAgain.Click
+        Me.PMA_ToolInside.Run()
+        If Me.PMA_ToolInside.Results Is Nothing OrElse Me.PMA_ToolInside.Results.Count = 0 Then
+            MessageBox.Show("新图片中没有找到模板，不能设置新原点！")
+            Exit Sub
+        End If
+        Dim Pose As CogTransform2DLinear = Me.PMA_ToolInside.Results(0).GetPose
+        Me.PMA_ToolInside.Pattern.TrainImage = Me.PMA_ToolInside.InputImage
+        Me.PMA_ToolInside.Pattern.Origin.TranslationX = Pose.TranslationX
+        Me.PMA_ToolInside.Pattern.Origin.TranslationY = Pose.TranslationY
+        Me.PMA_ToolInside.Pattern.Origin.Rotation = Pose.Rotation
+    End Sub
+    ''' <summary>
     ''' The tool is shown in its own modal form. Without a loaded tool, a message is shown instead.
     ''' </summary>
     Private Sub butShowPMAForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butShowPMAForm.Click
@@ -539,6 +555,15 @@ Partial Public Class HC_PMA
         '显示R
         nbUpDown.Visible = cbLimitR.Checked
     End Sub
+    ''' <summary>
+    ''' 常用角度: an entry ±N sets the angle range to -N..N degrees through the moved angle fields; the title entry does
+    ''' nothing.
+    ''' </summary>
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
+        If ComboBox1.SelectedIndex <= 0 OrElse Me.numAngleHighIn Is Nothing Then Exit Sub
+        Me.numAngleHighIn.Value = Val(Mid(ComboBox1.SelectedItem, 2))
+        Me.numAngleLowIn.Value = -Me.numAngleHighIn.Value
+    End Sub
 #Region "HC_TrainBtnClick"
     '==========训练选择按钮
     Public Sub btnTrainIn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTrainIn.Click
@@ -596,8 +621,13 @@ Partial Public Class HC_PMA
 #End Region
 
 #Region "HC_SetDefaulPram_Click"
-
-
+    ' The host sets (默认参数) or checks (参数检查) the tool's parameters, as with HC_TrainBtnClick.
+    Private Sub btSetDefaulPram_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btSetDefaulPram.Click
+        RaiseEvent HC_SetDefaulPram_Click(Me.PMA_ToolInside)
+    End Sub
+    Private Sub btCheckDefaulPram_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btCheckDefaulPram.Click
+        RaiseEvent HC_CheckDefaulPram_Click(Me.PMA_ToolInside)
+    End Sub
 #End Region
 
 

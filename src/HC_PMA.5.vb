@@ -57,6 +57,123 @@ Partial Public Class HC_PMA
 
     End Sub
 
+    ''' <summary>
+    ''' As in RepairCoordTemp, the jog panel shows while a train-region shape is selected.
+    ''' </summary>
+    Private Sub TrainRegion_Changed(ByVal sender As Object, ByVal e As Cognex.VisionPro.CogChangedEventArgs) Handles CogCircle_Object.Changed, CogRectangleAffine_Object.Changed
+        pnelMoveRecordBt.Visible = sender.Selected
+    End Sub
+    Private Sub btHide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btHide.Click
+        pnelMoveRecordBt.Hide()
+    End Sub
+
+#Region "训练区域微调"
+    ''' <summary>
+    ''' The step picked on the panel: 1, 0.05 or 0.01 (degrees for turns).
+    ''' </summary>
+    Private Function GetOffset() As Double
+        If rb100.Checked Then Return 1
+        If rb005.Checked Then Return 0.05
+        Return 0.01
+    End Function
+    ''' <summary>
+    ''' Jogs the train region as RepairCoordTemp jogs its shapes: X/Y steps (axes swapped and inverted as the axis fields
+    ''' say) move it, A degrees turn a rectangle, SizeRL/SizeUD grow its sides (a circle's radius by both).
+    ''' </summary>
+    Private Sub JogTrainRegion(ByVal X As Double, ByVal Y As Double, ByVal A As Double, Optional ByVal SizeRL As Double = 0, Optional ByVal SizeUD As Double = 0)
+        If HC_IsExChangAxisXY_Inside Then
+            Dim T As Double = X
+            X = Y
+            Y = T
+        End If
+        If HC_IsAxisXDirInventInside Then X = -X
+        If HC_IsAxisYDirInventInside Then Y = -Y
+        If HC_IsAxisADirInventInside Then A = -A
+        Select Case DrawTypeInside
+            Case DrawTypeEnumInside.circle
+                CogCircle_Object.CenterX += X
+                CogCircle_Object.CenterY += Y
+                CogCircle_Object.Radius += SizeRL + SizeUD
+            Case DrawTypeEnumInside.region
+                CogRectangleAffine_Object.CenterX += X
+                CogRectangleAffine_Object.CenterY += Y
+                CogRectangleAffine_Object.Rotation += A * Math.PI / 180
+                CogRectangleAffine_Object.SideXLength += SizeRL
+                CogRectangleAffine_Object.SideYLength += SizeUD
+            Case Else
+                MessageBox.Show("未选择图形类型！")
+        End Select
+    End Sub
+    ' Up and Left step positive, DRL turns positive, as on RepairCoordTemp's panel.
+    Private Sub btUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btUp.Click
+        JogTrainRegion(0, GetOffset(), 0)
+    End Sub
+    Private Sub btDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDown.Click
+        JogTrainRegion(0, -GetOffset(), 0)
+    End Sub
+    Private Sub btLeft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btLeft.Click
+        JogTrainRegion(GetOffset(), 0, 0)
+    End Sub
+    Private Sub btRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btRight.Click
+        JogTrainRegion(-GetOffset(), 0, 0)
+    End Sub
+    Private Sub bt_DRL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_DRL.Click
+        JogTrainRegion(0, 0, GetOffset())
+    End Sub
+    Private Sub bt_DLR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_DLR.Click
+        JogTrainRegion(0, 0, -GetOffset())
+    End Sub
+    Private Sub bt_BiggerRL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_BiggerRL.Click
+        JogTrainRegion(0, 0, 0, GetOffset())
+    End Sub
+    Private Sub bt_SmallerLR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SmallerLR.Click
+        JogTrainRegion(0, 0, 0, -GetOffset())
+    End Sub
+    Private Sub bt_BiggerUD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_BiggerUD.Click
+        JogTrainRegion(0, 0, 0, 0, GetOffset())
+    End Sub
+    Private Sub bt_SmallerUD_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SmallerUD.Click
+        JogTrainRegion(0, 0, 0, 0, -GetOffset())
+    End Sub
+
+    ''' <summary>
+    ''' 找圆: six rays (every 60 degrees) from the circle's centre over the train image. On each, the edge is the first
+    ''' point darker (内白) or lighter (内黑) by more than NupMoHu than the lightest (darkest) grey met before it, out to
+    ''' twice the radius; with cbLimitR only where the diameter is within nbUpDown of the circle's. The six points give
+    ''' the centre, where the circle moves, and the diameter shown in lbFindCircle.
+    ''' </summary>
+    Private Sub btFindCenterFromCircle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btFindCenterFromCircle.Click
+        If CogCircle_Object Is Nothing OrElse PMA_ToolInside.Pattern.TrainImage Is Nothing Then Exit Sub
+        Dim Img As ICogImage = PMA_ToolInside.Pattern.TrainImage, R As Double = CogCircle_Object.Radius
+        Dim ToPixel As ICogTransform2D = Img.GetTransform("#", CogCircle_Object.SelectedSpaceName)
+        Dim Sign As Integer = If(rbInIs_Bai.Checked, -1, 1), K0 As Integer = 0, K1 As Integer = CInt(2 * R)
+        If cbLimitR.Checked Then K0 = Math.Max(0, CInt(R - nbUpDown.Value / 2)) : K1 = CInt(R + nbUpDown.Value / 2)
+        Dim Points(5) As Coord_T_Coord.Coord_XY
+        Using Bmp As Bitmap = CogImageConvert.GetIntensityImage(Img, 0, 0, 0, 0).ToBitmap
+            For i As Integer = 0 To 5
+                Dim Cos As Double = Math.Cos(i * Math.PI / 3), Sin As Double = Math.Sin(i * Math.PI / 3), Ref As Integer
+                For k As Double = K0 To K1 Step 0.25
+                    Dim X, Y As Double
+                    ToPixel.MapPoint(CogCircle_Object.CenterX + k * Cos, CogCircle_Object.CenterY + k * Sin, X, Y)
+                    Dim Grey As Integer = Bmp.GetPixel(Math.Min(Math.Max(CInt(Math.Floor(X)), 0), Bmp.Width - 1), Math.Min(Math.Max(CInt(Math.Floor(Y)), 0), Bmp.Height - 1)).R
+                    If k > K0 AndAlso Sign * (Grey - Ref) > NupMoHu.Value Then Points(i) = New Coord_T_Coord.Coord_XY(CogCircle_Object.CenterX + (k - 0.125) * Cos, CogCircle_Object.CenterY + (k - 0.125) * Sin) : Exit For
+                    If k = K0 OrElse Sign * (Grey - Ref) < 0 Then Ref = Grey
+                Next
+                If Points(i) Is Nothing Then
+                    MessageBox.Show("没有找到圆！")
+                    Exit Sub
+                End If
+                Coord_T_Coord.HC_MachineSystemTwoCCD.SetCenterOfCirclePoint(i, Points(i))
+            Next
+        End Using
+        Dim Center As Coord_T_Coord.Coord_XY = Coord_T_Coord.HC_MachineSystemTwoCCD.GetCenterOfCircle_6Point()
+        CogCircle_Object.CenterX = Center.X
+        CogCircle_Object.CenterY = Center.Y
+        lbFindCircle.Text = "圆直径:" & Format(2 * Points.Average(Function(P) Coord_T_Coord.Coord_XY.GetLongOfTwoPoint(P, Center)), "0.00")
+        lbFindCircle.Visible = True
+    End Sub
+#End Region
+
     Private Sub btnTrain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTrain.Click
 
     End Sub

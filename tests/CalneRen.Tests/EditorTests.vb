@@ -5,17 +5,17 @@ Imports Cognex.VisionPro.PMAlign
 
 Public Class EditorTests
 
-    ''' <summary>200 x 150, dark grey with a white L whose corner is at (40, 35).</summary>
-    Private Shared Function Picture() As CogImage8Grey
+    ''' <summary>200 x 150, dark grey with a white L whose corner is at (40 + dx, 35 + dy).</summary>
+    Friend Shared Function Picture(Optional dx As Integer = 0, Optional dy As Integer = 0) As CogImage8Grey
         Using b As New Bitmap(200, 150), g = Graphics.FromImage(b)
             g.Clear(Color.FromArgb(60, 60, 60))
-            g.FillRectangle(Brushes.White, 40, 35, 40, 10)
-            g.FillRectangle(Brushes.White, 40, 35, 10, 30)
+            g.FillRectangle(Brushes.White, 40 + dx, 35 + dy, 40, 10)
+            g.FillRectangle(Brushes.White, 40 + dx, 35 + dy, 10, 30)
             Return New CogImage8Grey(b)
         End Using
     End Function
 
-    Private Shared Sub Raise(c As Control, what As String, e As EventArgs)
+    Friend Shared Sub Raise(c As Control, what As String, e As EventArgs)
         c.GetType().GetMethod(what, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {e})
     End Sub
 
