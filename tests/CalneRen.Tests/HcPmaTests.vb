@@ -19,7 +19,7 @@ Public Class HcPmaTests
     End Sub
 
     <Fact>
-    Public Sub JogPanel_ShowsForSelectedRegion_StepsMoveTurnAndSizeIt_HideHidesIt()
+    Public Sub JogPanel_ShowsForSelectedRegion_StepsMoveTurnAndSizeIt_HideHidesIt_NewRegionJoined()
         Dim t As New CogPMAlignTool, r As New CogRectangleAffine With {.CenterX = 60, .CenterY = 50, .SideXLength = 50, .SideYLength = 40}
         t.Pattern.TrainRegion = r
         Dim c = Pma(t)
@@ -32,6 +32,9 @@ Public Class HcPmaTests
         Assert.Equal({60.95, 50.95, 50.95, 40.9, 0.95}, {r.CenterX, r.CenterY, r.SideXLength, r.SideYLength, r.Rotation * 180 / Math.PI}.Select(Function(v) Math.Round(v, 6)))
         Click(c.btHide)
         Assert.False(c.pnelMoveRecordBt.Visible)
+        c.mComboBoxTrainFiel.SelectedIndex = 0
+        Assert.Same(t.Pattern.TrainRegion, c.CogCircle_Object)
+        Assert.Null(c.CogRectangleAffine_Object)
     End Sub
 
     ''' <summary>Centre (90, 70): white inside radius 15, black to 25, white to 40, black outside.</summary>
