@@ -257,8 +257,13 @@ Namespace Cognex.VisionPro
         End Function
 
         Private Function AllShapes() As IEnumerable(Of CogShape)
+            Return StaticGraphics.Items.Concat(Pickable())
+        End Function
+
+        ''' <summary>The shapes a click can reach: the record's (such as a train region) and the interactive graphics.</summary>
+        Private Function Pickable() As IEnumerable(Of CogShape)
             Dim r = TryCast(rec, ICogRecordGraphics)
-            Return StaticGraphics.Items.Concat(If(r Is Nothing, Enumerable.Empty(Of CogShape), r.Graphics())).Concat(InteractiveGraphics.Items)
+            Return If(r Is Nothing, Enumerable.Empty(Of CogShape), r.Graphics()).Concat(InteractiveGraphics.Items)
         End Function
 
         Private Function ImageBitmap() As Bitmap
@@ -320,13 +325,13 @@ Namespace Cognex.VisionPro
         End Function
 
         Private Function ShapeAt(p As Point, want As Func(Of CogShape, Boolean)) As CogShape
-            Return InteractiveGraphics.Items.LastOrDefault(Function(s)
+            Return Pickable().LastOrDefault(Function(s)
                                                                Dim t = ToScreen(s, ScreenFromPixel())
                                                                Return s.Visible AndAlso want(s) AndAlso t IsNot Nothing AndAlso s.HitTest(p, t)
                                                            End Function)
         End Function
 
-        ''' <summary>Pointer mode: a click selects the interactive shape under it (and unselects the rest) and drags it when it may move; Pan mode: dragging pans.</summary>
+        ''' <summary>Pointer mode: a click selects the interactive shape under it, the record's too (and unselects the rest) and drags it when it may move; Pan mode: dragging pans.</summary>
         Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
             MyBase.OnMouseDown(e)
             If e.Button <> MouseButtons.Left Then Return
@@ -336,7 +341,7 @@ Namespace Cognex.VisionPro
                 Return
             End If
             Dim hit = ShapeAt(e.Location, Function(s) s.Interactive)
-            For Each s In InteractiveGraphics.Items.ToList()
+            For Each s In Pickable().ToList()
                 If s IsNot hit Then s.Selected = False
             Next
             If hit Is Nothing Then Return

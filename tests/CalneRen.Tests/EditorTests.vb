@@ -20,7 +20,7 @@ Public Class EditorTests
     End Sub
 
     ''' <summary>A left-button mouse event on the display at (x, y) of the image space sp.</summary>
-    Private Shared Sub MouseAt(d As CogDisplayBase, what As String, x As Double, y As Double, Optional sp As String = ".")
+    Friend Shared Sub MouseAt(d As CogDisplayBase, what As String, x As Double, y As Double, Optional sp As String = ".")
         Dim sx, sy As Double
         d.GetTransform("*", sp).MapPoint(x, y, sx, sy)
         Raise(d, what, New MouseEventArgs(MouseButtons.Left, 1, CInt(sx), CInt(sy), 0))

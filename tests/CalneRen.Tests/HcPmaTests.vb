@@ -20,10 +20,12 @@ Public Class HcPmaTests
 
     <Fact>
     Public Sub JogPanel_ShowsForSelectedRegion_StepsMoveTurnAndSizeIt_HideHidesIt_NewRegionJoined()
-        Dim t As New CogPMAlignTool, r As New CogRectangleAffine With {.CenterX = 60, .CenterY = 50, .SideXLength = 50, .SideYLength = 40}
+        Dim t As New CogPMAlignTool, r As New CogRectangleAffine With {.CenterX = 60, .CenterY = 50, .SideXLength = 50, .SideYLength = 40, .Interactive = True}
+        t.Pattern.TrainImage = EditorTests.Picture()
         t.Pattern.TrainRegion = r
         Dim c = Pma(t)
-        r.Selected = True
+        EditorTests.MouseAt(c.CogDisplayTrain, "OnMouseDown", 60, 50)
+        EditorTests.MouseAt(c.CogDisplayTrain, "OnMouseUp", 60, 50)
         Assert.True(c.pnelMoveRecordBt.Visible)
         c.rb100.Checked = True
         Click(c.btUp, c.btLeft, c.bt_DRL, c.bt_BiggerRL, c.bt_BiggerUD)
