@@ -258,13 +258,7 @@ Namespace Cognex.VisionPro
             End Select
             s.Interactive = True
             s.Color = CogColorConstants.Blue
-            With disp.InteractiveGraphics
-                .Add(s, ShapeGroup, True)
-                .Items.RemoveAt(.Items.Count - 1)
-                .Groups.RemoveAt(.Groups.Count - 1)
-                .Items.Insert(1, s)
-                .Groups.Insert(1, ShapeGroup)
-            End With
+            disp.InteractiveGraphics.Insert(1, s, ShapeGroup)
         End Sub
 
         ''' <summary>Shows the pixel under the mouse; with the brush, the left button paints it don't care.</summary>
@@ -315,8 +309,8 @@ Namespace Cognex.VisionPro
                 Marshal.Copy(argb, 0, d.Scan0, argb.Length)
                 bmp.UnlockBits(d)
             End If
-            Dim m = toScreen.Matrix(), old = g.Transform
-            g.Transform = New Matrix(CSng(m(0)), CSng(m(2)), CSng(m(1)), CSng(m(3)), CSng(toScreen.TranslationX), CSng(toScreen.TranslationY))
+            Dim old = g.Transform
+            g.Transform = toScreen.GdiMatrix()
             g.DrawImage(bmp, New RectangleF(0, 0, img.Width, img.Height))
             g.Transform = old
         End Sub

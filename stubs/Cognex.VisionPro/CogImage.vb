@@ -102,7 +102,7 @@ Namespace Cognex.VisionPro
             bmp.UnlockBits(d)
             For i = 0 To W * H - 1
                 If planeCount = 1 Then
-                    Planes(0)(i) = CByte((raw(4 * i + 2) * 299 + raw(4 * i + 1) * 587 + raw(4 * i) * 114) \ 1000)
+                    Planes(0)(i) = Luma(raw(4 * i + 2), raw(4 * i + 1), raw(4 * i))
                 Else
                     For k = 0 To 2
                         Planes(k)(i) = raw(4 * i + 2 - k)
@@ -152,9 +152,13 @@ Namespace Cognex.VisionPro
             If Planes.Length = 1 Then Return Planes(0)
             Dim g(W * H - 1) As Byte
             For i = 0 To g.Length - 1
-                g(i) = CByte((Planes(0)(i) * 299 + Planes(1)(i) * 587 + Planes(2)(i) * 114) \ 1000)
+                g(i) = Luma(Planes(0)(i), Planes(1)(i), Planes(2)(i))
             Next
             Return g
+        End Function
+
+        Private Shared Function Luma(r As Integer, g As Integer, b As Integer) As Byte
+            Return CByte((r * 299 + g * 587 + b * 114) \ 1000)
         End Function
 
         ''' <summary>A copy with its own pixels and space tree.</summary>

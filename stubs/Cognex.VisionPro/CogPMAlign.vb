@@ -224,7 +224,7 @@ Namespace Cognex.VisionPro.PMAlign
         Friend Sub New(img As CogImageBase, mask As CogImage8Grey, region As CogShape)
             Dim w = img.W, h = img.H
             If mask IsNot Nothing AndAlso (mask.W <> w OrElse mask.H <> h) Then Throw New ArgumentException("TrainImageMask must have the size of TrainImage.")
-            Outline = If(region Is Nothing, {New PointF(0, 0), New PointF(w, 0), New PointF(w, h), New PointF(0, h)}, MapAll(img.Tree.GetTransform("#", region.SelectedSpaceName), region.Outline()))
+            Outline = If(region Is Nothing, {New PointF(0, 0), New PointF(w, 0), New PointF(w, h), New PointF(0, h)}, CogShape.MapAll(img.Tree.GetTransform("#", region.SelectedSpaceName), region.Outline()))
             Dim g = img.Grey().Select(Function(b) CSng(b)).ToArray(), care(w * h - 1) As Single
             Dim x0 = w, y0 = h, x1 = -1, y1 = -1
             For y = 0 To h - 1
@@ -264,10 +264,6 @@ Namespace Cognex.VisionPro.PMAlign
             Return {New CogPointMarker With {.X = x0, .Y = y0, .SelectedSpaceName = space},
                 New CogLineSegment With {.StartX = x0, .StartY = y0, .EndX = x1, .EndY = y1, .EndPointAdornment = CogLineSegmentAdornmentConstants.PointArrow, .SelectedSpaceName = space},
                 New CogLineSegment With {.StartX = x0, .StartY = y0, .EndX = x2, .EndY = y2, .EndPointAdornment = CogLineSegmentAdornmentConstants.PointArrow, .SelectedSpaceName = space}}
-        End Function
-
-        Friend Shared Function MapAll(t As CogTransform2DLinear, pts As PointF()) As PointF()
-            Return pts.Select(Function(p) CogShape.MapF(t, p.X, p.Y)).ToArray()
         End Function
 
         ''' <summary>Even-odd test of a point against a closed outline.</summary>
@@ -467,14 +463,14 @@ Namespace Cognex.VisionPro.PMAlign
                 If input Is Nothing Then Throw New InvalidOperationException("No input image.")
                 If Not pat.Trained Then Throw New InvalidOperationException("The pattern is not trained.")
                 Dim img = DirectCast(input, CogImageBase), m = pat.Model, sel = input.SelectedSpaceName
-                Dim region = If(SearchRegion Is Nothing, Nothing, PatternModel.MapAll(img.Tree.GetTransform("#", SearchRegion.SelectedSpaceName), SearchRegion.Outline()))
-                Dim search = If(SearchRegion Is Nothing, Nothing, PatternModel.MapAll(img.Tree.GetTransform(sel, SearchRegion.SelectedSpaceName), SearchRegion.Outline()))
+                Dim region = If(SearchRegion Is Nothing, Nothing, CogShape.MapAll(img.Tree.GetTransform("#", SearchRegion.SelectedSpaceName), SearchRegion.Outline()))
+                Dim search = If(SearchRegion Is Nothing, Nothing, CogShape.MapAll(img.Tree.GetTransform(sel, SearchRegion.SelectedSpaceName), SearchRegion.Outline()))
                 Dim originInTrain = DirectCast(pat.TrainImage.GetTransform("#", pat.TrainImage.SelectedSpaceName), CogTransform2DLinear).Compose(pat.Origin)
                 Dim res As New CogPMAlignResults
                 For Each r In m.Find(img, region, RunParams)
                     Dim c = Math.Cos(r(3)), s = Math.Sin(r(3)) ' train pixels -> input pixels, then -> input's selected space
                     Dim match = img.Tree.GetTransform(sel, "#").Compose(CogTransform2DLinear.FromMatrix(c, -s, s, c, r(1) - c * m.Cx + s * m.Cy, r(2) - s * m.Cx - c * m.Cy))
-                    res.Items.Add(New CogPMAlignResult(r(0), match.Compose(originInTrain), PatternModel.MapAll(match, m.Outline), search, sel, m.Size / 4))
+                    res.Items.Add(New CogPMAlignResult(r(0), match.Compose(originInTrain), CogShape.MapAll(match, m.Outline), search, sel, m.Size / 4))
                 Next
                 _Results = res
                 RunStatus.Result = CogToolResultConstants.Accept

@@ -37,8 +37,12 @@ Namespace Cognex.VisionPro
         End Property
 
         Public Sub Add(graphic As CogShape, groupName As String, Optional selectable As Boolean = True)
-            Items.Add(graphic)
-            Groups.Add(groupName)
+            Insert(Items.Count, graphic, groupName)
+        End Sub
+
+        Friend Sub Insert(index As Integer, graphic As CogShape, groupName As String)
+            Items.Insert(index, graphic)
+            Groups.Insert(index, groupName)
             AddHandler graphic.Changed, AddressOf Repaint
             owner.Invalidate()
         End Sub
@@ -294,10 +298,9 @@ Namespace Cognex.VisionPro
 
         Private Sub Render(g As Graphics, screenFromPixel As CogTransform2DLinear)
             If img IsNot Nothing AndAlso img.Width > 0 Then
-                Dim m = screenFromPixel.Matrix()
                 g.InterpolationMode = InterpolationMode.NearestNeighbor
                 g.PixelOffsetMode = PixelOffsetMode.Half
-                g.Transform = New Matrix(CSng(m(0)), CSng(m(2)), CSng(m(1)), CSng(m(3)), CSng(screenFromPixel.TranslationX), CSng(screenFromPixel.TranslationY))
+                g.Transform = screenFromPixel.GdiMatrix()
                 g.DrawImage(ImageBitmap(), New RectangleF(0, 0, img.Width, img.Height))
                 g.ResetTransform()
                 g.PixelOffsetMode = PixelOffsetMode.Default

@@ -134,7 +134,11 @@ Namespace Cognex.VisionPro
         Friend Overridable ReadOnly Property Closed As Boolean = True
 
         Friend Overridable Function ScreenOutline(toScreen As CogTransform2DLinear) As PointF()
-            Return Outline().Select(Function(p) MapF(toScreen, p.X, p.Y)).ToArray()
+            Return MapAll(toScreen, Outline())
+        End Function
+
+        Friend Shared Function MapAll(t As CogTransform2DLinear, pts As PointF()) As PointF()
+            Return pts.Select(Function(p) MapF(t, p.X, p.Y)).ToArray()
         End Function
 
         Friend Shared Function MapF(t As CogTransform2DLinear, x As Double, y As Double) As PointF
@@ -166,16 +170,6 @@ Namespace Cognex.VisionPro
             Using path As New GraphicsPath, pen As New Pen(System.Drawing.Color.Black, 9)
                 If Closed AndAlso pts.Length > 2 Then path.AddPolygon(pts) Else path.AddLines(pts)
                 Return (Closed AndAlso path.IsVisible(p)) OrElse path.IsOutlineVisible(p, pen)
-            End Using
-        End Function
-
-        ''' <summary>Whether a point of the shape's own space lies inside its outline (for regions).</summary>
-        Friend Function Contains(x As Double, y As Double) As Boolean
-            Dim pts = Outline()
-            If pts.Length < 3 Then Return False
-            Using path As New GraphicsPath
-                path.AddPolygon(pts)
-                Return path.IsVisible(CSng(x), CSng(y))
             End Using
         End Function
 
@@ -366,18 +360,13 @@ Namespace Cognex.VisionPro
             End Set
         End Property
 
-        ''' <summary>The point at (s, t) of the unit square centred on 0 (s along the X side, t along the Y side).</summary>
-        Friend Function PointAt(s As Double, t As Double) As PointF
-            Return New PointF(CSng(cx + s * sx * Math.Cos(rot) - t * sy * Math.Sin(rot + skw)), CSng(cy + s * sx * Math.Sin(rot) + t * sy * Math.Cos(rot + skw)))
-        End Function
-
         ''' <summary>Maps (s, t) of the unit square centred on 0 onto the rectangle.</summary>
         Friend Function UnitToShape() As CogTransform2DLinear
             Return CogTransform2DLinear.FromMatrix(sx * Math.Cos(rot), -sy * Math.Sin(rot + skw), sx * Math.Sin(rot), sy * Math.Cos(rot + skw), cx, cy)
         End Function
 
         Friend Overrides Function Outline() As PointF()
-            Return {PointAt(-0.5, -0.5), PointAt(0.5, -0.5), PointAt(0.5, 0.5), PointAt(-0.5, 0.5)}
+            Return MapAll(UnitToShape(), {New PointF(-0.5F, -0.5F), New PointF(0.5F, -0.5F), New PointF(0.5F, 0.5F), New PointF(-0.5F, 0.5F)})
         End Function
 
         Friend Overrides Sub MoveBy(dx As Double, dy As Double)

@@ -105,6 +105,12 @@ Namespace Cognex.VisionPro
             Return {p(4) * Math.Cos(p(2)), -p(5) * Math.Sin(p(2) + p(3)), p(4) * Math.Sin(p(2)), p(5) * Math.Cos(p(2) + p(3))}
         End Function
 
+        ''' <summary>The same mapping as a GDI+ matrix (for drawing).</summary>
+        Friend Function GdiMatrix() As Drawing2D.Matrix
+            Dim m = Matrix()
+            Return New Drawing2D.Matrix(CSng(m(0)), CSng(m(2)), CSng(m(1)), CSng(m(3)), CSng(p(0)), CSng(p(1)))
+        End Function
+
         Friend Shared Function FromMatrix(a As Double, b As Double, c As Double, d As Double, tx As Double, ty As Double) As CogTransform2DLinear
             Dim r = Math.Atan2(c, a)
             Return New CogTransform2DLinear With {.p = {tx, ty, r, Math.IEEERemainder(Math.Atan2(-b, d) - r, 2 * Math.PI), Math.Sqrt(a * a + c * c), Math.Sqrt(b * b + d * d)}}
