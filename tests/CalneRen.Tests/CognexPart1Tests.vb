@@ -29,17 +29,13 @@ Public Class CognexPart1Tests
         Return r
     End Function
 
-    Private Shared Sub RaiseMouse(c As Control, name As String, x As Integer, y As Integer)
-        GetType(Control).GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
-    End Sub
-
     <Fact>
     Public Sub DisplayMeaserLine_AddsMeasuringLinesOnClick()
         Dim disp As New CogRecordDisplay With {.Size = New Size(400, 200), .Image = GreyImage(200, 100)}
         Dim chk As New CheckBox
         Dim m As New DisplayMeaserLine(chk, disp, New Point(0, 0), New Point(400, 200), 2.0, True)
         chk.Checked = True
-        RaiseMouse(disp, "OnMouseDown", 10, 10)
+        EditorTests.Raise(disp, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
         Dim i = disp.InteractiveGraphics.FindItem("LineStaticBackSeeTrigA", Cognex.VisionPro.Display.CogDisplayZOrderConstants.Top)
         Assert.NotEqual(-1, i)
         Assert.NotEqual(-1, disp.InteractiveGraphics.FindItem("LineStaticBackSeeTrigB", Cognex.VisionPro.Display.CogDisplayZOrderConstants.Top))

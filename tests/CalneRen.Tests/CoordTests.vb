@@ -6,7 +6,7 @@ Imports CalneRen
 ' (head) centre at the M origin; laser centre (100, 50).
 Public Class CoordTests
 
-    Private Shared Function Sys() As HC_MachineSystemTwoCCD
+    Friend Shared Function Sys() As HC_MachineSystemTwoCCD
         Return New HC_MachineSystemTwoCCD(0, 1, 1, 1, 0, 2, 300, New Coord_XY(0, 0), 10, 20, 100, 50)
     End Function
 

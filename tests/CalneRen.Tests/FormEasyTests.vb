@@ -5,10 +5,6 @@ Imports CalneRen
 ' against the member called directly with the same numbers.
 Public Class FormEasyTests
 
-    Private Shared Function Sys() As HC_MachineSystemTwoCCD
-        Return New HC_MachineSystemTwoCCD(0, 1, 1, 1, 0, 2, 300, New Coord_XY(0, 0), 10, 20, 100, 50)
-    End Function
-
     Private Shared Function Open(s As HC_MachineSystemTwoCCD) As Form_Easy
         s.ShowForm_WithParam()
         Return Application.OpenForms.OfType(Of Form_Easy)().Last()
@@ -60,7 +56,7 @@ Public Class FormEasyTests
 
     <Fact>
     Public Sub ShowForm_WithParam_ShowsValuesAndHandsItsObject()
-        Dim s = Sys()
+        Dim s = CoordTests.Sys()
         Using f = Open(s)
             Assert.Same(s, f.HC_CCD_System5Fuction)
             Shows(f, "TextB_OM_sin", 0, "TextB_OM_cos", 1, "TextB_tnoT_sin", 1, "TextB_tnoT_k", 2, "TextBCCDMachineX", 300, "TextBCCDMachineY", 0,
@@ -70,7 +66,7 @@ Public Class FormEasyTests
 
     <Fact>
     Public Sub CreateObject_FromBoxes_ShowObjectOpensIt_EmptyBoxGivesMessage()
-        Using f = Open(Sys())
+        Using f = Open(CoordTests.Sys())
             Fill(f, "TextB_OM_k=1.5 TextBCCD2CenterInM_x=400 tbLaserCenterM_A=7 tbLaserCenterM_B=8")
             Click(f.BtCreateObject)
             Dim s = f.HC_CCD_System5Fuction
@@ -90,11 +86,11 @@ Public Class FormEasyTests
 
     <Fact>
     Public Sub SystemPage_LaserHeadCentreAndRepairRatio()
-        Dim s = Sys(), ab As New Coord_XY
+        Dim s = CoordTests.Sys(), ab As New Coord_XY
         Using f = Open(s)
             Fill(f, "TextBox65=1 TextBox66=2 TextBox67=80 TextBox68=3 TextBox69=30 TextBCCD2CenterInM_x=5 TextBCCD2CenterInM_y=6")
             Click(f.Button29, f.bt_ChangHeadCenter, f.bt_IsUseRepairBiLi)
-            Sys().RootLaser_EveryPoint_NoSameHight(1, 2, 80, 3, 30, ab)
+            CoordTests.Sys().RootLaser_EveryPoint_NoSameHight(1, 2, 80, 3, 30, ab)
             Shows(f, "tbLaserCenterM_A", ab.X, "tbLaserCenterM_B", ab.Y)
             Assert.Equal({5.0, 6.0}, {s.UpSuctionTrigPositinoCenterInM_inside.X, s.UpSuctionTrigPositinoCenterInM_inside.Y})
             Assert.False(s.IsRepairCoordUseBili_flag_inside)
@@ -105,7 +101,7 @@ Public Class FormEasyTests
 
     <Fact>
     Public Sub Mark_GivesAxisCoordOfAnyPoint()
-        Dim s = Sys(), r As Coord_XY = Nothing
+        Dim s = CoordTests.Sys(), r As Coord_XY = Nothing
         Using f = Open(s)
             Fill(f, "TextMark1AxisX=100 TextMark1AxisY=30 TextMark1WL_X=1 TextMark1WL_Y=2 TextAnyPointWL_X=11 TextAnyPointWL_Y=7")
             Click(f.BtRootMark)
@@ -116,7 +112,7 @@ Public Class FormEasyTests
 
     <Fact>
     Public Sub JustCADPaste_TnoAndTM()
-        Dim s = Sys(), r1 As New MathResultHc, r2 As New MathResultHc
+        Dim s = CoordTests.Sys(), r1 As New MathResultHc, r2 As New MathResultHc
         Using f = Open(s)
             Fill(f, Root)
             f.ComboBox1.SelectedIndex = 2
@@ -131,7 +127,7 @@ Public Class FormEasyTests
 
     <Fact>
     Public Sub BackSee_TnoAndTM()
-        Dim s = Sys(), r1 As Coord_XY = Nothing, r2 As Coord_XY = Nothing
+        Dim s = CoordTests.Sys(), r1 As Coord_XY = Nothing, r2 As Coord_XY = Nothing
         Using f = Open(s)
             Fill(f, Root)
             Click(f.BtRootBackSee, f.Button39)
@@ -143,7 +139,7 @@ Public Class FormEasyTests
 
     <Fact>
     Public Sub PtoP_WithoutAndWithMark()
-        Dim s = Sys()
+        Dim s = CoordTests.Sys()
         Dim ptp = Function() New PtP_PastePointCCD(New Coord_XY(120, 30), New Coord_XYA(0, 0, -1.5))
         Dim rpP As New RepairCoord(1, 0, 0), tpP As New CCDResultTP(5, 0, -1.5, 10)
         Using f = Open(s)
@@ -172,7 +168,7 @@ Public Class FormEasyTests
 
     <Fact>
     Public Sub AngleConversion()
-        Dim s = Sys()
+        Dim s = CoordTests.Sys()
         Using f = Open(s)
             Fill(f, "tb_Deg2Reg_Deg=90 tb_Reg2Deg_Reg=1")
             Click(f.bt_Deg2Reg, f.bt__Reg2Deg)
@@ -189,7 +185,7 @@ Public Class FormEasyTests
         d.UpCCD_1SetPram1(New Coord_XY(3, 4), New Coord_XY(7, 8))
         d.UpCCD_2SetPram2(New Coord_XY(4, 4), New Coord_XY(7, 6))
         d.UpCCD_3Root(v(5), v(6), v(7), v(8), v(9))
-        Using f = Open(Sys())
+        Using f = Open(CoordTests.Sys())
             Fill(f, "tbDownOldX1=1 tbDownOldY1=1 tbDownAxisX1=10 tbDownAxisY1=0 tbDownOldX2=1 tbDownOldY2=3 tbDownAxisX2=14 tbDownAxisY2=0 " &
                  "tbUpTnoX1=3 tbUpTnoY1=4 tbUpAxisX1=7 tbUpAxisY1=8 tbUpTnoX2=4 tbUpTnoY2=4 tbUpAxisX2=7 tbUpAxisY2=6")
             Click(f.Button32, f.Button33, f.btGetAngleM, f.Button34, f.Button35, f.btGetAngleT)
@@ -200,7 +196,7 @@ Public Class FormEasyTests
 
     <Fact>
     Public Sub CircleCentre_FromSixBoxes()
-        Using f = Open(Sys())
+        Using f = Open(CoordTests.Sys())
             Fill(f, "tb_X1=8 tb_Y1=4 tb_X2=3 tb_Y2=9 tb_X3=-2 tb_Y3=4 tb_X4=6 tb_Y4=8 tb_X5=0 tb_Y5=8 tb_X6=7 tb_Y6=7")
             Click(f.Button36)
             Dim c = HC_MachineSystemTwoCCD.GetCenterOfCircle_6Point()
@@ -211,7 +207,7 @@ Public Class FormEasyTests
 
     <Fact>
     Public Sub MT_Offset()
-        Dim s = Sys()
+        Dim s = CoordTests.Sys()
         Using f = Open(s)
             Fill(f, "tbXYm_X=130 tbXYm_Y=-10 tb_CurrentAxis_X=120 tb_CurrentAxis_Y=30 tb_KnowPoit_InT_X=1 tb_KnowPoit_InT_Y=2")
             Click(f.Button37)
@@ -222,7 +218,7 @@ Public Class FormEasyTests
 
     <Fact>
     Public Sub TwoMarkLength()
-        Dim s = Sys(), bili, cad, lm As Double
+        Dim s = CoordTests.Sys(), bili, cad, lm As Double
         Using f = Open(s)
             Fill(f, Root)
             Click(f.btTwoMarkLong)
