@@ -259,6 +259,8 @@ Partial Public Module Coord_T_Coord
 
             newform.TextMT_AB_X.Text = ChangCoord_M_T.Get_A
             newform.TextMT_AB_Y.Text = ChangCoord_M_T.Get_B
+            newform.tbLaserCenterM_A.Text = X0_LaserCenterInM_X_A
+            newform.tbLaserCenterM_B.Text = X0_LaserCenterInM_Y_B
             newform.HC_CCD_System5Fuction = Me
             newform.Show()
         End Sub

@@ -28,12 +28,14 @@ Partial Public Class Form_Easy
     ''' </summary>
     Dim TrueOrFalse As Boolean
 
-    '读数的做法同 FormProduceAddHelper_Dir.btOK_Click: 转换放在 Try 里, 不是数字时提示
+    '读数的做法同 FormProduceAddHelper_Dir.btOK_Click: 转换放在 Try 里, 不是数字时提示; 计算函数抛出的提示(如两Mark同点)照原文显示
     Private Sub Calc(ByVal job As Action)
         Try
             job()
         Catch ex As InvalidCastException
             MessageBox.Show("你输入的数值出错！请重新输入数字！")
+        Catch ex As ApplicationException
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
     Private Function N(ByVal tb As TextBox) As Double

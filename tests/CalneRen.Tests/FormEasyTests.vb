@@ -60,17 +60,17 @@ Public Class FormEasyTests
         Using f = Open(s)
             Assert.Same(s, f.HC_CCD_System5Fuction)
             Shows(f, "TextB_OM_sin", 0, "TextB_OM_cos", 1, "TextB_tnoT_sin", 1, "TextB_tnoT_k", 2, "TextBCCDMachineX", 300, "TextBCCDMachineY", 0,
-                  "TextBCCD2CenterInM_x", 0, "TextMT_AB_X", 10, "TextMT_AB_Y", 20)
+                  "TextBCCD2CenterInM_x", 0, "TextMT_AB_X", 10, "TextMT_AB_Y", 20, "tbLaserCenterM_A", 100, "tbLaserCenterM_B", 50)
         End Using
     End Sub
 
     <Fact>
     Public Sub CreateObject_FromBoxes_ShowObjectOpensIt_EmptyBoxGivesMessage()
         Using f = Open(CoordTests.Sys())
-            Fill(f, "TextB_OM_k=1.5 TextBCCD2CenterInM_x=400 tbLaserCenterM_A=7 tbLaserCenterM_B=8")
+            Fill(f, "TextB_OM_k=1.5 TextBCCD2CenterInM_x=400")
             Click(f.BtCreateObject)
             Dim s = f.HC_CCD_System5Fuction
-            Assert.Equal({1.5, 2, 300, 400, 10, 20, 7, 8}, {s.ChangCoord_Old_M.Get_K, s.ChangCoord_Tno_T.Get_K, s.CCD_UpTrigMachinePositino_X_inside, s.UpSuctionTrigPositinoCenterInM_inside.X,
+            Assert.Equal({1.5, 2, 300, 400, 10, 20, 100, 50}, {s.ChangCoord_Old_M.Get_K, s.ChangCoord_Tno_T.Get_K, s.CCD_UpTrigMachinePositino_X_inside, s.UpSuctionTrigPositinoCenterInM_inside.X,
                                                            s.ChangCoord_M_T.Get_A, s.ChangCoord_M_T.Get_B, s.X0_LaserCenterInM_X_A, s.X0_LaserCenterInM_Y_B})
             Fill(f, "TextBCCDMachineX=")
             Answering(Sub() f.BtCreateObject.PerformClick())
@@ -223,6 +223,11 @@ Public Class FormEasyTests
             Fill(f, Root)
             Click(f.btTwoMarkLong)
             Shows(f, "TextBigSmall_mm", s.GetTwoMarkLongEorr_AbsMM_Tno(M(0), M(1), bili, cad, lm), "TextBigSmall_Bili", bili)
+            ' Marks on one spot: the function's own message, the result boxes as they were
+            Fill(f, "TMark2_WL_CoordX=0")
+            Answering(Sub() f.btTwoMarkLong.PerformClick())
+            Assert.Contains("两Mark点的距离为0", Assert.Single(Messages))
+            Shows(f, "TextBigSmall_Bili", bili)
         End Using
     End Sub
 
