@@ -547,20 +547,24 @@ Public Class Form3PointToRect
         If Me.CogCircle_Object.Visible = True Then
             Me.DrawResult_0AllNG_1RectOK_2CircleOK = 2
         End If
-        ' Hide rather than Close keeps the instance and its graphics alive for the caller to read
-        ' and for the next ShowForm_King call.
-        Me.Hide()
+        ' Ending the modal dialog through DialogResult hides the form without disposing it, so the
+        ' instance and its graphics stay alive for the caller to read and for the next
+        ' ShowForm_King call, and the opener is enabled again.
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub btCancel_Click(sender As Object, e As EventArgs) Handles btCancel.Click
         Me.DrawResult_0AllNG_1RectOK_2CircleOK = 0
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 
     Private Sub Form3PointToRect_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        ' Closing is always cancelled, so the X button acts like hiding. DrawResult keeps the 0
-        ' set in ShowForm_King unless confirm already ran.
-        e.Cancel = True 'canncel 设置为true则窗体不关闭，仍可操作
-        Me.Hide()
+        ' A modal dialog closed with the X button ends like cancel and is hidden, not disposed.
+        ' Shown modeless, closing is cancelled and the form hidden. DrawResult keeps the 0 set in
+        ' ShowForm_King unless confirm already ran.
+        If Not Me.Modal Then
+            e.Cancel = True 'canncel 设置为true则窗体不关闭，仍可操作
+            Me.Hide()
+        End If
     End Sub
 End Class

@@ -17,7 +17,10 @@ Public Module GlobleModule
             Next
         Next
         Dim Form2D As New Form With {.Text = Table2D.TableName, .Size = New Size(900, 500)}
-        Form2D.Controls.Add(New DataGridView With {.Dock = DockStyle.Fill, .DataSource = Table2D, .ReadOnly = True, .AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells})
+        Dim Grid As New DataGridView With {.Dock = DockStyle.Fill, .DataSource = Table2D, .ReadOnly = True, .AllowUserToAddRows = False}
+        Form2D.Controls.Add(Grid)
+        '列宽在窗体显示、表格有了行之后再按单元格定
+        AddHandler Form2D.Shown, Sub() Grid.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
         Form2D.Show()
     End Sub
 End Module

@@ -57,6 +57,7 @@ Public Class PicGetForm
         '-------------------------------------------------------------------------------------------------------------------------------------------
         With Frm            '截图窗体大小属性
             .Name = "Ayaya"
+            .StartPosition = FormStartPosition.Manual
             .Location = New Point(0, 0)
             .Size = Point_Frm_Size
             .FormBorderStyle = FormBorderStyle.None

@@ -157,10 +157,21 @@ Namespace Cognex.VisionPro
                 Return rec
             End Get
             Set(value As ICogRecord)
+                For Each s In RecordShapes()
+                    RemoveHandler s.Changed, AddressOf RecordShapeChanged
+                Next
                 rec = value
+                For Each s In RecordShapes()
+                    AddHandler s.Changed, AddressOf RecordShapeChanged
+                Next
                 Invalidate()
             End Set
         End Property
+
+        ''' <summary>A shape of the shown record (such as a dragged train region) changed: draw it at its new place.</summary>
+        Private Sub RecordShapeChanged(sender As Object, e As CogChangedEventArgs)
+            Invalidate()
+        End Sub
 
         ''' <summary>The image's coordinate-space tree.</summary>
         Public ReadOnly Property UserPixelTree As CogCoordinateSpaceTree
@@ -266,8 +277,12 @@ Namespace Cognex.VisionPro
 
         ''' <summary>The shapes a click can reach: the record's (such as a train region) and the interactive graphics.</summary>
         Private Function Pickable() As IEnumerable(Of CogShape)
+            Return RecordShapes().Concat(InteractiveGraphics.Items)
+        End Function
+
+        Private Function RecordShapes() As IEnumerable(Of CogShape)
             Dim r = TryCast(rec, ICogRecordGraphics)
-            Return If(r Is Nothing, Enumerable.Empty(Of CogShape), r.Graphics()).Concat(InteractiveGraphics.Items)
+            Return If(r Is Nothing, Enumerable.Empty(Of CogShape), r.Graphics())
         End Function
 
         Private Function ImageBitmap() As Bitmap

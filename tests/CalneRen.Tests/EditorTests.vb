@@ -47,8 +47,9 @@ Public Class EditorTests
     End Sub
 
     <Fact>
-    Public Sub Form3PointToRect_RectangleAndCircleFromThreePoints()
-        Dim f As New Form3PointToRect, d = f.CogRecord3PointToRect
+    Public Sub Form3PointToRect_RectangleAndCircleFromThreePoints_OpenerEnabledAgain()
+        Dim f As New Form3PointToRect, d = f.CogRecord3PointToRect, opener As New Form
+        opener.Show()
         InDialog(f, Sub() f.ShowForm_King(Picture()), Sub()
                                                           MouseAt(d, "OnMouseDown", 40, 50)
                                                           MouseAt(d, "OnMouseDown", 140, 50)
@@ -57,6 +58,7 @@ Public Class EditorTests
                                                           f.btSetOK.PerformClick()
                                                       End Sub)
         Assert.Equal(1, f.DrawResult_0AllNG_1RectOK_2CircleOK)
+        Assert.True(opener.Enabled)
         With f.CogRectangleAffine_Object
             Assert.Equal(90, .CenterX, 0)
             Assert.Equal(65, .CenterY, 0)
@@ -75,6 +77,13 @@ Public Class EditorTests
         Assert.Equal(100, f.CogCircle_Object.CenterX, 0)
         Assert.Equal(75, f.CogCircle_Object.CenterY, 0)
         Assert.Equal(40, f.CogCircle_Object.Radius, 0)
+        ' OK above, Cancel and the window's X here: each ends the dialog with the opener enabled again
+        For Each ending As Action In {Sub() f.btCancel.PerformClick(), Sub() f.Close()}
+            InDialog(f, Sub() f.ShowForm_King(Picture()), ending)
+            Assert.Equal(0, f.DrawResult_0AllNG_1RectOK_2CircleOK)
+            Assert.True(opener.Enabled)
+        Next
+        opener.Dispose()
     End Sub
 
     <Fact>

@@ -27,8 +27,12 @@ Public Class HcPmaTests
         EditorTests.MouseAt(c.CogDisplayTrain, "OnMouseDown", 60, 50)
         EditorTests.MouseAt(c.CogDisplayTrain, "OnMouseUp", 60, 50)
         Assert.True(c.pnelMoveRecordBt.Visible)
+        ' The display redraws the region of its record when a step moves it
+        Dim Handle = c.CogDisplayTrain.Handle, Redraws = 0
+        AddHandler c.CogDisplayTrain.Invalidated, Sub() Redraws += 1
         c.rb100.Checked = True
         Click(c.btUp, c.btLeft, c.bt_DRL, c.bt_BiggerRL, c.bt_BiggerUD)
+        Assert.NotEqual(0, Redraws)
         c.rb005.Checked = True
         Click(c.btDown, c.btRight, c.bt_DLR, c.bt_SmallerLR, c.bt_SmallerUD, c.bt_SmallerUD)
         Assert.Equal({60.95, 50.95, 50.95, 40.9, 0.95}, {r.CenterX, r.CenterY, r.SideXLength, r.SideYLength, r.Rotation * 180 / Math.PI}.Select(Function(v) Math.Round(v, 6)))
