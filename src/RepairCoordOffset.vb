@@ -104,6 +104,7 @@ Public Module RepairCoordOffset
 
             DataGridViewRepair_Inside.SelectionMode = DataGridViewSelectionMode.FullRowSelect '整行选中
 
+            DataGridViewRepair_Inside.AllowUserToAddRows = False
             DataGridViewRepair_Inside.AllowUserToOrderColumns = False
             DataGridViewRepair_Inside.AllowUserToResizeColumns = False
             DataGridViewRepair_Inside.AllowUserToResizeRows = False
@@ -138,6 +139,7 @@ Public Module RepairCoordOffset
 
             DataGridViewRepair_Inside_LinShiBiao.SelectionMode = DataGridViewSelectionMode.FullRowSelect '整行选中
 
+            DataGridViewRepair_Inside_LinShiBiao.AllowUserToAddRows = False
             DataGridViewRepair_Inside_LinShiBiao.AllowUserToOrderColumns = False
             DataGridViewRepair_Inside_LinShiBiao.AllowUserToResizeColumns = False
             DataGridViewRepair_Inside_LinShiBiao.AllowUserToResizeRows = False

@@ -78,7 +78,9 @@ Public Class TablesTests
         Assert.False(F.pnlConvert.Visible)
         F.btOutPut2D.PerformClick()
         Dim Form2D = Application.OpenForms.Cast(Of Form).Last(Function(x) x.Text = "二维补偿表")
-        Dim Table2D As DataTable = DirectCast(Form2D.Controls(0), DataGridView).DataSource
+        Dim Grid2D = DirectCast(Form2D.Controls(0), DataGridView), Table2D As DataTable = Grid2D.DataSource
+        Application.DoEvents()
+        Assert.All(Grid2D.Columns.Cast(Of DataGridViewColumn).Skip(1), Sub(c) Assert.True(c.Width > TextRenderer.MeasureText("OK(105,54)  NG(110,58)", Grid2D.Font).Width, c.Width & " px"))
         Assert.Equal({3, 4}, {Table2D.Rows.Count, Table2D.Columns.Count})
         Assert.All(Table2D.Rows.Cast(Of DataRow), Sub(r) Assert.DoesNotContain(DBNull.Value, r.ItemArray))
         Assert.Equal("OK(105,54)  NG(110,58)", Table2D.Rows(1)("列2"))
@@ -97,7 +99,7 @@ Public Class TablesTests
             Offsets.Rows.Add(Idx, 0.5, 0, 0, False, False)
         Next
         Dim DbPath = TableFile(Offsets)
-        Using F As New Form, Grid As New DataGridView With {.AllowUserToAddRows = False}, GridLinShi As New DataGridView
+        Using F As New Form, Grid As New DataGridView, GridLinShi As New DataGridView
             F.Controls.AddRange({Grid, GridLinShi})
             F.Show()
             Dim W As New RepairCoordOffset.TiaoPianWeiClass
@@ -105,11 +107,18 @@ Public Class TablesTests
             W.ReadRepairCoordFromDB_JustUseChangProNO_Inition(4, "")
             W.SelectRows(RepairCoordOffset.SelectRowsType._2_2)
             W.WriteOffset_X(0.25)
+            W.SetCheckRePaste()
+            W.SetCheckNoPaste_LinShi()
             W.RepairCoord_H_SaveToDB()
             Assert.Equal(0.75, W.RePairCoordResult(4).OffsetValue.X)
+            Assert.True(W.RePairCoordResult(4).IsSetNotPaste_LinShi)
+            Assert.True(W.ReadRepairCoordFromDB_JustUseChangProNO_Inition(3, ""))
+            Assert.Equal({3, 3}, {Grid.Rows.Count, GridLinShi.Rows.Count})
         End Using
         Dim Saved As New PLC_Access_DB(DbPath, "SELECT * FROM 偏移表", "", "")
-        Assert.Equal({0.5, 0.75, 0.5, 0.75}, Saved.Table_Inside.Rows.Cast(Of DataRow).OrderBy(Function(r) r("idx")).Select(Function(r) CDbl(r("dx"))))
+        Dim SavedRows = Saved.Table_Inside.Rows.Cast(Of DataRow).OrderBy(Function(r) r("idx"))
+        Assert.Equal({0.5, 0.75, 0.5}, SavedRows.Select(Function(r) CDbl(r("dx"))))
+        Assert.Equal({False, True, False}, SavedRows.Select(Function(r) CBool(r("检测重贴"))))
         IO.File.Delete(DbPath)
     End Sub
 
