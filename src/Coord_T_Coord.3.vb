@@ -404,12 +404,13 @@ Partial Public Module Coord_T_Coord
             Dim ACosAngle1Deg As Double
             Dim IsErro_inside1 As Boolean = False
             ' First root. The cos and sin it gives must both lie in [-1, 1], otherwise the root
-            ' has no real angle and the second root is not tried.
+            ' has no real angle, the error flag is set and the second root is not tried.
             Dim XMoveHai As Double = LongLine_K * (Temp_K_BB4AC + LongLine_Temp_KXK)
             Dim CosAngle1 As Double = -((XMoveHai * Temp_AA_B + Temp_AA_C) / LongLine_A_Pow2)
             Dim SinAngle1 As Double = -((XMoveHai * Temp_Dou_B_K + Temp_Dou_b_C) / LongLine_A_Pow2)
             If CosAngle1 < -1 Or CosAngle1 > 1 Or SinAngle1 < -1 Or SinAngle1 > 1 Then
                 IsErro_inside1 = True
+                Out_IsEorr = True
                 Out_EorrString = "在当前位置计算到不够位置位置旋转到中心B，原因值域异常！"
                 Out_WhenCentrX_Abs = TpCcdResult_M_TwoAngleIsDeg.CurrentAxisX_Coord
                 Out_WhenCentrC_Deg_Abs = TpCcdResult_M_TwoAngleIsDeg.CurrentAxisC_AngleDeg
@@ -425,6 +426,7 @@ Partial Public Module Coord_T_Coord
                 Dim SinAngle2 As Double = -((XMoveHai2 * Temp_Dou_B_K + Temp_Dou_b_C) / LongLine_A_Pow2)
                 If CosAngle2 < -1 Or CosAngle2 > 1 Or SinAngle2 < -1 Or SinAngle2 > 1 Then
                     IsErro_inside2 = True
+                    Out_IsEorr = True
                     Out_EorrString = "在当前位置计算到不够位置位置旋转到中心C，原因值域异常！"
                     Out_WhenCentrX_Abs = TpCcdResult_M_TwoAngleIsDeg.CurrentAxisX_Coord
                     Out_WhenCentrC_Deg_Abs = TpCcdResult_M_TwoAngleIsDeg.CurrentAxisC_AngleDeg

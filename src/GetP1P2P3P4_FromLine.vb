@@ -124,12 +124,14 @@ Public Class GetP1P2P3P4_FromLine
 
 
         Dim RectSize As Coord_XY = New Coord_XY,
-            IsRunOK As Boolean, EorrStri As String = ""
+            IsRunOK As Boolean = True, EorrStri As String = ""
         Point3_out.X = x3
         Point3_out.Y = y3
 
-        ' A width below 0.001 puts P3 on Point2, so the helper takes its failure branch.
+        ' A width below 0.001 puts P3 on Point2, and coincident line points put Point1 on Point2,
+        ' so the helper takes its failure branch. Its message is thrown, as there is no rectangle.
         GetRcetPram_hc(Point1, Point2, Point3_out, RectCenter_AngleDegX_To_Y_out, RectSize, Point4_out, IsRunOK, EorrStri)
+        If IsRunOK = False Then Throw New ApplicationException(EorrStri)
         RectCenter_AngleDegP3_To_P2_out = RectCenter_AngleDegX_To_Y_out
 
     End Sub

@@ -39,9 +39,10 @@ Public Class PointToPointHC
             ' calls share one Try, so if the first throws, the second never runs.
             Calibrated(PointOK1, PointOK2, PointOK3, PointOK4, PointNG1, PointNG2, PointNG3, PointNG4, CalibNPointToNPoint_NgToOk)
         Catch ex As Exception
-            ' Failures are shown in a message box and not rethrown, so the object is still
-            ' created.
+            ' Failures are shown in a message box and rethrown, so no uncalibrated object is
+            ' handed out.
             MessageBox.Show(ex.Message)
+            Throw
         End Try
 
 

@@ -32,12 +32,13 @@ Public Class PointToPointOnlyOK2NG_HC
                    ByVal PointOK2 As Coord_XY,
                    ByVal PointOK3 As Coord_XY,
                    ByVal PointOK4 As Coord_XY)
-        ' A calibration failure is shown in a message box and not rethrown, so the object is
-        ' still created.
+        ' A calibration failure is shown in a message box and rethrown, so no uncalibrated
+        ' object is handed out.
         Try
             Calibrated(PointNG1, PointNG2, PointNG3, PointNG4, PointOK1, PointOK2, PointOK3, PointOK4, CalibNPointToNPoint_OkToNG)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
+            Throw
         End Try
 
 

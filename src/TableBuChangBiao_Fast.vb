@@ -452,8 +452,10 @@ Public Class TableBuChangBiao_Fast
         '判断查找是不是成功
         If IsHave_LeftDown <> 1 Or IsHave_LeftUp <> 1 Or IsHave_RightUp <> 1 Or IsHave_RightDown <> 1 Then
             ' This runs when any corner is found zero times or more than once. The method then
-            ' returns (0,0) before the calibration is touched.
+            ' sets the error flag and text and returns (0,0) before the calibration is touched.
             MessageBox.Show("查找时，有行数大于1超出范围！")
+            IsEorr = True
+            OutEorrString = "查找时，有行数大于1超出范围！"
             Return New Coord_XY(0, 0)
         End If
 
@@ -562,6 +564,8 @@ Public Class TableBuChangBiao_Fast
         '判断查找是不是成功
         If IsHave_LeftDown <> 1 Or IsHave_LeftUp <> 1 Or IsHave_RightUp <> 1 Or IsHave_RightDown <> 1 Then
             MessageBox.Show("查找时，有行数大于1超出范围！")
+            IsEorr = True
+            OutEorrString = "查找时，有行数大于1超出范围！"
             Return New Coord_XY(0, 0)
         End If
 

@@ -402,14 +402,19 @@ Public Module WeiTiaoModule
             If HC_IsAxisYDirInventInside = True Then
                 x_KY = -1
             End If
-            ' No X/Y swap is applied on output. When HC_IsExChangAxisXY_Inside is set, MoveX steps
-            ' end up in Eorr_Y and MoveY steps in Eorr_X.
-            Eorr_X = x_KX * (Eorr_X_Temp)
-            Eorr_Y = x_KY * (Eorr_Y_Temp)
-            ' The angle offset is not multiplied by a sign here, unlike X and Y. M_A_Inside
-            ' already flips the step when HC_IsAxisADirInventInside is set, so with inversion on,
-            ' a +1 degree step rotates the shape by -1 degree and is reported as -1.
-            Eorr_A = Eorr_A_Temp
+            ' MoveX and MoveY swap the axes when HC_IsExChangAxisXY_Inside is set, so the swap is
+            ' undone here: MoveX steps, which moved the shape along Y, come back in Eorr_X.
+            If HC_IsExChangAxisXY_Inside = True Then
+                Eorr_X = x_KY * (Eorr_Y_Temp)
+                Eorr_Y = x_KX * (Eorr_X_Temp)
+            Else
+                Eorr_X = x_KX * (Eorr_X_Temp)
+                Eorr_Y = x_KY * (Eorr_Y_Temp)
+            End If
+            ' M_A_Inside flips the step when HC_IsAxisADirInventInside is set, so the angle is
+            ' flipped back here as X and Y are: a +1 degree step rotates the shape by -1 degree
+            ' and is reported as +1.
+            Eorr_A = If(HC_IsAxisADirInventInside, -Eorr_A_Temp, Eorr_A_Temp)
         End Sub
         ''' <summary>
         ''' Each Changed event rechecks Selected, so the step panel is shown only while this shape

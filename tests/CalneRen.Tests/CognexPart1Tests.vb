@@ -167,6 +167,10 @@ Public Class CognexPart1Tests
             Assert.Equal(p.X, back.X, 9)
             Assert.Equal(p.Y, back.Y, 9)
         Next
+        ' Points on one line have no fit: no object is made, in either class
+        Dim line = Enumerable.Range(0, 4).Select(Function(i) New Coord_T_Coord.Coord_XY(i, i)).ToArray()
+        Answering(Sub() Assert.ThrowsAny(Of Exception)(Function() New PointToPointHC(line(0), line(1), line(2), line(3), line(0), line(1), line(2), line(3))))
+        Answering(Sub() Assert.ThrowsAny(Of Exception)(Function() New PointToPointOnlyOK2NG_HC(line(0), line(1), line(2), line(3), line(0), line(1), line(2), line(3))))
     End Sub
 
 End Class

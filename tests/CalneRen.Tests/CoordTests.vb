@@ -145,6 +145,11 @@ Public Class CoordTests
         Sys().GetGotoCenterCoord(New CCDResultTP_WithAxisX(3, 4, 10, 300), err, msg, x, c)
         Assert.False(err)
         Near(0.000001, 295, x, -43.1301, c)
+        ' Point (95, 0) level with the head centre (100, 0) at X 400: the cos of the turn-0 root comes
+        ' out just past 1, and X and C come back unchanged with the error flag set.
+        Sys().GetGotoCenterCoord(New CCDResultTP_WithAxisX(95, 0, 10, 400), err, msg, x, c)
+        Assert.True(err)
+        Near(0, 400, x, 10, c)
     End Sub
 
     <Fact>
@@ -183,6 +188,8 @@ Public Class CoordTests
         Near(0.02, 0, pts(0).X, 5, pts(0).Y, 10, pts(1).X, 5, pts(1).Y, 10, pts(2).X, -5, pts(2).Y, 0, pts(3).X, -5, pts(3).Y)
         g.GetLine_RegionPoins(New Coord_XY(0, 0), New Coord_XY(10, 0), 5, c)
         Near(0.1, 5, c.X, 0, c.Y, 0, c.A)
+        ' Both line points on one spot give no rectangle.
+        Assert.Throws(Of ApplicationException)(Sub() g.GetLine_RegionPoins(New Coord_XY(3, 3), New Coord_XY(3, 3), 5, c))
     End Sub
 
 End Class

@@ -47,6 +47,16 @@ Public Class TablesTests
         T = New TableBuChangBiao_Fast(GridTableFile(2, 4), "补偿表", DenChaShuLeiIs.Pram_OK)
         AssertAt(102, 51, T.GetOK_FromNG(New Coord_T_Coord.Coord_XY(104, 52), IsEorr, EorrString, False))
         AssertAt(116, 63, T.GetNG_FromOK(New Coord_T_Coord.Coord_XY(107.5, 56), IsEorr, EorrString, False))
+        Assert.False(IsEorr)
+        ' Without the row (3,3), cell (2,2) lacks a corner: both ways flag the point
+        Dim Db As New PLC_Access_DB(GridTableFile(2), "SELECT * FROM 补偿表", "", "")
+        Db.Table_Inside.Rows.RemoveAt(8)
+        Answering(Sub() T = New TableBuChangBiao_Fast(Db, DenChaShuLeiIs.Pram_OK))
+        Answering(Sub() T.GetOK_FromNG(New Coord_T_Coord.Coord_XY(115, 58), IsEorr, EorrString, False))
+        Assert.True(IsEorr)
+        IsEorr = False
+        Answering(Sub() T.GetNG_FromOK(New Coord_T_Coord.Coord_XY(107.5, 56), IsEorr, EorrString, False))
+        Assert.True(IsEorr)
     End Sub
 
     <Fact>
@@ -122,11 +132,13 @@ Public Class TablesTests
         IO.File.Delete(DbPath)
     End Sub
 
-    <Fact>
-    Public Sub RepairCoordTemp_GivesTheStepsAsOffsetAndHidesItsPanel()
+    <Theory>
+    <InlineData(False, False, False)>
+    <InlineData(True, True, True)>
+    Public Sub RepairCoordTemp_GivesTheStepsAsOffsetAndHidesItsPanel(SwapXY As Boolean, InvertX As Boolean, InvertA As Boolean)
         Using F As New Form, Disp As New CogRecordDisplay
             F.Controls.Add(Disp)
-            Dim R As New WeiTiaoModule.RepairCoordTemp(Disp, F, New Point(0, 0), 2, False, False, False, False)
+            Dim R As New WeiTiaoModule.RepairCoordTemp(Disp, F, New Point(0, 0), 2, SwapXY, InvertX, False, InvertA)
             F.Show()
             R.SelectRectangle()
             R.SetSoureCoord()
