@@ -256,14 +256,15 @@ Public Module CogFunction
         Else
             Try
                 ' Read mode opens the file for input, and Run fills OutputImage from it.
-                Dim tempIMFT01 As ImageFile.CogImageFileTool = New ImageFile.CogImageFileTool : tempIMFT01.Operator.Open(PictureFromPath, ImageFile.CogImageFileModeConstants.Read) : tempIMFT01.Run()
-                If IfIsCogImage8Grey = True Then
-                    GetImageTemp01 = CogImageConvert.GetIntensityImage(tempIMFT01.OutputImage, 0, 0, 0, 0)  '0代表全部
-                Else
-                    ' Without the flag the image keeps whatever format the file holds. The return
-                    ' type is only ICogImage, so the result is not always 24-bit color.
-                    GetImageTemp01 = tempIMFT01.OutputImage
-                End If
+                Using tempIMFT01 As ImageFile.CogImageFileTool = New ImageFile.CogImageFileTool : tempIMFT01.Operator.Open(PictureFromPath, ImageFile.CogImageFileModeConstants.Read) : tempIMFT01.Run()
+                    If IfIsCogImage8Grey = True Then
+                        GetImageTemp01 = CogImageConvert.GetIntensityImage(tempIMFT01.OutputImage, 0, 0, 0, 0)  '0代表全部
+                    Else
+                        ' Without the flag the image keeps whatever format the file holds. The return
+                        ' type is only ICogImage, so the result is not always 24-bit color.
+                        GetImageTemp01 = tempIMFT01.OutputImage
+                    End If
+                End Using
             Catch ex As Exception
                 System.Windows.Forms.MessageBox.Show( _
                 "《 本次获取图片失败失败！！，函数将返回Nothing！》" & "------错误信息如下" & System.Environment.NewLine & System.Environment.NewLine & _
@@ -431,11 +432,11 @@ Public Module CogFunction
         ' the argument, so a grey image held in an ICogImage variable goes to the ICogImage
         ' overload.
         Try
-            Dim cogImageFileTool As New Cognex.VisionPro.ImageFile.CogImageFileTool()
-            cogImageFileTool.InputImage = CogImage_
-            cogImageFileTool.Operator.Open(ImageFilePath, Cognex.VisionPro.ImageFile.CogImageFileModeConstants.Write)
-            cogImageFileTool.Run()
-            cogImageFileTool.Dispose()
+            Using cogImageFileTool As New Cognex.VisionPro.ImageFile.CogImageFileTool()
+                cogImageFileTool.InputImage = CogImage_
+                cogImageFileTool.Operator.Open(ImageFilePath, Cognex.VisionPro.ImageFile.CogImageFileModeConstants.Write)
+                cogImageFileTool.Run()
+            End Using
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message + vbNewLine + "保存图片出出错了", "出错了！！---lorlero")
         End Try
@@ -451,11 +452,11 @@ Public Module CogFunction
     ''' <param name="ImageFilePath">ima为JPG,或bmp,默认路径为C:\SaveImage.bmp</param>
     Public Sub HC_SaveCogImageTo_File(ByVal CogImage_ As Cognex.VisionPro.CogImage24PlanarColor, Optional ByVal ImageFilePath As String = ("C:\SaveImage.bmp"))
         Try
-            Dim cogImageFileTool As New Cognex.VisionPro.ImageFile.CogImageFileTool()
-            cogImageFileTool.InputImage = CogImage_
-            cogImageFileTool.Operator.Open(ImageFilePath, Cognex.VisionPro.ImageFile.CogImageFileModeConstants.Write)
-            cogImageFileTool.Run()
-            cogImageFileTool.Dispose()
+            Using cogImageFileTool As New Cognex.VisionPro.ImageFile.CogImageFileTool()
+                cogImageFileTool.InputImage = CogImage_
+                cogImageFileTool.Operator.Open(ImageFilePath, Cognex.VisionPro.ImageFile.CogImageFileModeConstants.Write)
+                cogImageFileTool.Run()
+            End Using
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message + vbNewLine + "保存图片出出错了", "出错了！！---lorlero")
         End Try
@@ -468,11 +469,11 @@ Public Module CogFunction
     ''' <param name="ImageFilePath">ima为JPG,或bmp,默认路径为C:\SaveImage.bmp</param>
     Public Sub HC_SaveCogImageTo_File(ByVal CogImage_ As Cognex.VisionPro.ICogImage, Optional ByVal ImageFilePath As String = ("C:\SaveImage.bmp"))
         Try
-            Dim cogImageFileTool As New Cognex.VisionPro.ImageFile.CogImageFileTool()
-            cogImageFileTool.InputImage = CogImage_
-            cogImageFileTool.Operator.Open(ImageFilePath, Cognex.VisionPro.ImageFile.CogImageFileModeConstants.Write)
-            cogImageFileTool.Run()
-            cogImageFileTool.Dispose()
+            Using cogImageFileTool As New Cognex.VisionPro.ImageFile.CogImageFileTool()
+                cogImageFileTool.InputImage = CogImage_
+                cogImageFileTool.Operator.Open(ImageFilePath, Cognex.VisionPro.ImageFile.CogImageFileModeConstants.Write)
+                cogImageFileTool.Run()
+            End Using
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message + vbNewLine + "保存图片出出错了", "出错了！！---lorlero")
         End Try
@@ -493,9 +494,10 @@ Public Module CogFunction
     Public Sub HC_SaveCogImage_WithRecord_To_File(ByVal CogRecordDisplay_ As Cognex.VisionPro.CogRecordDisplay, _
                                                   Optional ByVal ImageFilePath As String = ("C:\SaveImage.bmp"))
         Try
-            Dim bi As Bitmap = CType(CogRecordDisplay_.CreateContentBitmap(Cognex.VisionPro.Display.CogDisplayContentBitmapConstants.Image, Nothing, 0), Bitmap)
-            ' The file is always written in BMP format, whatever extension ImageFilePath carries.
-            bi.Save(ImageFilePath, System.Drawing.Imaging.ImageFormat.Bmp)
+            Using bi As Bitmap = CType(CogRecordDisplay_.CreateContentBitmap(Cognex.VisionPro.Display.CogDisplayContentBitmapConstants.Image, Nothing, 0), Bitmap)
+                ' The file is always written in BMP format, whatever extension ImageFilePath carries.
+                bi.Save(ImageFilePath, System.Drawing.Imaging.ImageFormat.Bmp)
+            End Using
         Catch ex As Exception
             System.Windows.Forms.MessageBox.Show(ex.Message + vbNewLine + "保存图片出出错了", "出错了！！---lorlero")
         End Try
@@ -534,7 +536,7 @@ Public Module CogFunction
         Dim Show_length_shouj As New Coord_T_Coord.Coord_XY(real_Coords_shouj.X - TempVar_X, real_Coords_shouj.Y - TempVar_Y)
 
         '把求出来的坐标系和实际的高宽得出的缩放系统
-        Dim Zoom_width = (CogDisplayToShowBigger_in.Height / (Math.Abs(Show_length_shouj.X) + ShowMoreXianShu))
+        Dim Zoom_width = (Math.Min(CogDisplayToShowBigger_in.Width, CogDisplayToShowBigger_in.Height) / (Math.Abs(Show_length_shouj.X) + ShowMoreXianShu))
         Zoom_Out = Zoom_width
     End Sub
 
@@ -650,8 +652,8 @@ Public Module CogFunction
                 Windows.Forms.Application.Exit()
             End Try
             ' Complete is raised after each acquisition finishes. The handler is attached once per
-            ' instance.
-            AddHandler mAcqFifo.Complete, AddressOf Fifo_GetImageFinish
+            ' instance, when a fifo was loaded.
+            If Not mAcqFifo Is Nothing Then AddHandler mAcqFifo.Complete, AddressOf Fifo_GetImageFinish
         End Sub
         ''' <summary>
         ''' 完成的话，执行这个函数，完成标识为True,可以再来新的获取图片的请求了
@@ -669,8 +671,8 @@ Public Module CogFunction
         ''' 服务器，连接通信，相机开始获取，处理结果，触发，相机获取，处理触发，显示图片，CogRecord,FIFO,相机初始化，
         ''' </remarks>
         Public Sub StartGetImage()
-            ' The flag goes False before the flush, and only the Complete handler sets it back. It
-            ' therefore stays False until a Complete event arrives, even if Flush throws.
+            ' The flag goes False before the flush, and the Complete handler sets it back. When Flush
+            ' or StartAcquire throws, the flag is set back and the error goes on to the caller.
             GetImageFinish = False          '获取图片完成标识
             Try
                 ' Flush discards acquisitions still pending in the fifo and images not yet
@@ -679,6 +681,8 @@ Public Module CogFunction
                 mAcqFifo.StartAcquire()
             Catch e As Exception
                 System.Windows.Forms.MessageBox.Show(e.Message)  '空白提示错误
+                GetImageFinish = True
+                Throw
             End Try
         End Sub
     End Class

@@ -111,6 +111,8 @@ Partial Public Class HC_PMA
             CogDisplayT.GetTransform(CogDisplayT.Image.SelectedSpaceName, CogDisplayT.UserPixelTree.RootName).MapPoint(CogDisplayT.Image.Width / 2, CogDisplayT.Image.Height / 2, Row_Center, Column_Center)
             CrossType.X = Row_Center
             CrossType.Y = Column_Center
+            ' The marker of the previous call is removed, so the display holds one crosshair.
+            CogRecordDisplay_DeleteText(CogDisplayT, "CrossDisplay")
             CogDisplayT.StaticGraphics.Add(CrossType, "CrossDisplay")
         Catch ex As Exception
         End Try

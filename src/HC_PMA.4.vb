@@ -408,6 +408,7 @@ Partial Public Class HC_PMA
                     Return TrainRecord
                 End If
             End If
+            tempPMATool.Dispose()
         End If
         Return Nothing
     End Function
@@ -532,7 +533,7 @@ Partial Public Class HC_PMA
             End If
         End If
         '检测模板有没有训练
-        If Me.PMA_Inside Is Nothing Or Me.PMA_Inside.Subject Is Nothing Then
+        If Me.PMA_Inside Is Nothing OrElse Me.PMA_Inside.Subject Is Nothing Then
         Else
             ' The button text and colour show the subject's trained state. Red means not trained,
             ' whatever the last train click did.

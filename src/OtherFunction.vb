@@ -147,15 +147,15 @@ Public Module OtherFunction
                 If CogPMA.Results.Count >= 1 Then
                     If OutPutInverseModle.IsPMAResultsExchangXtoY = True Then
                         ' With the swap, the pose X goes to Y and the pose Y goes to X.
-                        CoordResult_Y = Val(CogPMA.Results.Item(0).GetPose.TranslationX.ToString("###.######"))
-                        CoordResult_X = Val(CogPMA.Results.Item(0).GetPose.TranslationY.ToString("###.######"))
+                        CoordResult_Y = Val(CogPMA.Results.Item(0).GetPose.TranslationX.ToString("###.######", Globalization.CultureInfo.InvariantCulture))
+                        CoordResult_X = Val(CogPMA.Results.Item(0).GetPose.TranslationY.ToString("###.######", Globalization.CultureInfo.InvariantCulture))
                     Else
                         ' The format rounds to six decimals, e.g. 12.34567891 gives "12.345679"
                         ' and then 12.345679. A zero formats as "", which Val reads as 0.
-                        CoordResult_X = Val(CogPMA.Results.Item(0).GetPose.TranslationX.ToString("###.######"))
-                        CoordResult_Y = Val(CogPMA.Results.Item(0).GetPose.TranslationY.ToString("###.######"))
+                        CoordResult_X = Val(CogPMA.Results.Item(0).GetPose.TranslationX.ToString("###.######", Globalization.CultureInfo.InvariantCulture))
+                        CoordResult_Y = Val(CogPMA.Results.Item(0).GetPose.TranslationY.ToString("###.######", Globalization.CultureInfo.InvariantCulture))
                     End If
-                    CoordResult_A_deg = Val(CogMisc.RadToDeg(CogPMA.Results.Item(0).GetPose.Rotation()).ToString("###.######"))
+                    CoordResult_A_deg = Val(CogMisc.RadToDeg(CogPMA.Results.Item(0).GetPose.Rotation()).ToString("###.######", Globalization.CultureInfo.InvariantCulture))
                     IsFinishSuccessfully = True
                 Else
                     IsFinishSuccessfully = False
@@ -170,9 +170,9 @@ Public Module OtherFunction
                     ' name throws, which ends in failure with zeros.
                     Dim transform As ICogTransform2D = CogPMA.InputImage.GetTransform(OutputCoordUseSpace, CogPMA.InputImage.SelectedSpaceName)
                     Dim X_Out1, Y_Out1 As Double
-                    ' Only X and Y are mapped; the angle stays in the pose's own space. The swap
-                    ' has already happened, so swapped values are what get mapped.
-                    transform.MapPoint(CoordResult_X, CoordResult_Y, X_Out1, Y_Out1)
+                    ' Only X and Y are mapped; the angle stays in the pose's own space. The pose's
+                    ' own X and Y are mapped, and the mapped values keep the swap.
+                    If OutPutInverseModle.IsPMAResultsExchangXtoY Then transform.MapPoint(CoordResult_Y, CoordResult_X, Y_Out1, X_Out1) Else transform.MapPoint(CoordResult_X, CoordResult_Y, X_Out1, Y_Out1)
                     CoordResult_X = X_Out1
                     CoordResult_Y = Y_Out1
                 End If
@@ -184,7 +184,7 @@ Public Module OtherFunction
                 ' Returning here skips the negation below, so failure always yields zeros.
                 Exit Sub
             End Try
-            ' Order of steps: swap, then space mapping, then negation.
+            ' Order of steps: swap, then space mapping of the pose (swap kept), then negation.
             Select Case OutPutInverseModle.InverseModle
                 Case InverseModle_Enm.NoInverse
                 Case InverseModle_Enm.X
@@ -218,14 +218,14 @@ Public Module OtherFunction
                 ' end in failure.
                 If CogPMA.Results.Count = 1 Then
                     If OutPutInverseModle.IsPMAResultsExchangXtoY = True Then
-                        CoordResult_Y = Val(CogPMA.Results.Item(0).GetPose.TranslationX.ToString("###.######"))
-                        CoordResult_X = Val(CogPMA.Results.Item(0).GetPose.TranslationY.ToString("###.######"))
+                        CoordResult_Y = Val(CogPMA.Results.Item(0).GetPose.TranslationX.ToString("###.######", Globalization.CultureInfo.InvariantCulture))
+                        CoordResult_X = Val(CogPMA.Results.Item(0).GetPose.TranslationY.ToString("###.######", Globalization.CultureInfo.InvariantCulture))
                     Else
-                        CoordResult_X = Val(CogPMA.Results.Item(0).GetPose.TranslationX.ToString("###.######"))
-                        CoordResult_Y = Val(CogPMA.Results.Item(0).GetPose.TranslationY.ToString("###.######"))
+                        CoordResult_X = Val(CogPMA.Results.Item(0).GetPose.TranslationX.ToString("###.######", Globalization.CultureInfo.InvariantCulture))
+                        CoordResult_Y = Val(CogPMA.Results.Item(0).GetPose.TranslationY.ToString("###.######", Globalization.CultureInfo.InvariantCulture))
                     End If
                     ' Rotation is kept in radians, rounded to six decimals.
-                    CoordResult_A_Reg = Val(CogPMA.Results.Item(0).GetPose.Rotation().ToString("###.######"))
+                    CoordResult_A_Reg = Val(CogPMA.Results.Item(0).GetPose.Rotation().ToString("###.######", Globalization.CultureInfo.InvariantCulture))
                     IsFinishSuccessfully = True
                 Else
                     IsFinishSuccessfully = False
@@ -239,7 +239,7 @@ Public Module OtherFunction
                 If IsFinishSuccessfully = True And OutputCoordUseSpace <> "" Then
                     Dim transform As ICogTransform2D = CogPMA.InputImage.GetTransform(OutputCoordUseSpace, CogPMA.InputImage.SelectedSpaceName)
                     Dim X_Out1, Y_Out1 As Double
-                    transform.MapPoint(CoordResult_X, CoordResult_Y, X_Out1, Y_Out1)
+                    If OutPutInverseModle.IsPMAResultsExchangXtoY Then transform.MapPoint(CoordResult_Y, CoordResult_X, Y_Out1, X_Out1) Else transform.MapPoint(CoordResult_X, CoordResult_Y, X_Out1, Y_Out1)
                     CoordResult_X = X_Out1
                     CoordResult_Y = Y_Out1
                 End If

@@ -38,7 +38,7 @@ Public Class PMA_TrainRecordMove
         PMA0.InputImage = PMA0.Pattern.TrainImage
         PMA0.SearchRegion = Nothing
         PMA0.Run()
-        If IsNothing(PMA0.Results) Then Exit Sub
+        If IsNothing(PMA0.Results) Then PMA0.Dispose() : Exit Sub
 
         ' With no match, any old outline is removed and only the notice is shown.
         If (PMA0.Results.Count < 1) Then
@@ -46,6 +46,7 @@ Public Class PMA_TrainRecordMove
 
             Dim TextString As String = "未找到匹配特征！"
             SetDisText(TextString, DisplaysObject, "SetDisTextcogLable", 10, 30)
+            PMA0.Dispose()
             Exit Sub
         End If
 

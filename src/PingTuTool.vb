@@ -106,7 +106,8 @@ Public Class PingTuTool
             ImageM = CopyRegionTool.OutputImage
 
             Dim CogImage11 As CogImage8Grey = CogOneImageFlipRotate_Hc_Object.GetFlipRotateImage(ImageM, OperationInPixelSpace, "")
-            ' SaveBmpToFile saves this last stitched result.
+            ' SaveBmpToFile saves this last stitched result; the one before it is released.
+            If Not SaveBmp Is Nothing Then SaveBmp.Dispose()
             SaveBmp = CogImage11.ToBitmap
 
             Return CogImage11

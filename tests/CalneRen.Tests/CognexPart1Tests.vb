@@ -94,6 +94,28 @@ Public Class CognexPart1Tests
     End Sub
 
     <Fact>
+    Public Sub Camera_DamagedFileGivesNoFifo_FailedGrabReachesCallerAndFreesTheFlag()
+        Dim vpp = IO.Path.GetTempFileName(), cam As CogFunction.HC_CogGetImage = Nothing
+        IO.File.WriteAllText(vpp, "not a vision file")
+        Answering(Sub() cam = New CogFunction.HC_CogGetImage(vpp))
+        Assert.Null(cam.mAcqFifo)
+        ' the camera's image file is missing, so the grab fails
+        SaveCogObjectToVPP(New CogFileAcqFifo With {.ImageFileName = vpp & ".bmp"}, vpp)
+        cam = New CogFunction.HC_CogGetImage(vpp)
+        Answering(Sub() Assert.ThrowsAny(Of IO.IOException)(Sub() cam.StartGetImage()))
+        Assert.Single(Messages)
+        Assert.True(cam.GetImageFinish)
+        IO.File.Delete(vpp)
+    End Sub
+
+    <Fact>
+    Public Sub DisplayZoom_FitsTheDistanceOnANarrowDisplay()
+        Dim disp As New CogRecordDisplay With {.Size = New Size(200, 400), .Image = GreyImage(100, 100)}, zoom As Double
+        GetDispayZoom(disp, 50, 0, zoom)
+        Assert.Equal(4.0, zoom)
+    End Sub
+
+    <Fact>
     Public Sub ImageFile_SavedAndReadBack()
         Dim path = IO.Path.GetTempFileName() & ".bmp"
         HC_SaveCogImageTo_File(GreyImage(20, 10, New Point(7, 3)), path)
@@ -152,6 +174,10 @@ Public Class CognexPart1Tests
         Assert.Equal(New Size(20, 16), New Size(big.Width, big.Height))
         ' tile (X, Y) starts at ((X - 1) * 10, (2 - Y) * 8): Y = 1 is the bottom row
         Assert.Equal({New Point(1, 11), New Point(12, 11), New Point(1, 4), New Point(12, 4)}.OrderBy(Function(p) p.Y * 100 + p.X), BrightPixels(big))
+        ' a new stitch releases the bitmap kept from the one before
+        Dim kept As Bitmap = GetType(PingTuTool).GetField("SaveBmp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(tool)
+        tool.PingTu(Cognex.VisionPro.ImageProcessing.CogIPOneImageFlipRotateOperationConstants.None)
+        Assert.Throws(Of ArgumentException)(Function() kept.Width)
     End Sub
 
     <Fact>

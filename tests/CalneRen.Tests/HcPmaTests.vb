@@ -106,6 +106,21 @@ Public Class HcPmaTests
     End Sub
 
     <Fact>
+    Public Sub InputDisplay_KeepsOneCrosshairOverRuns_TrainStateTimerWithoutEditor()
+        Dim t As New CogPMAlignTool With {.InputImage = EditorTests.Picture()}, c = Pma(t), editor = c.PMA_Inside
+        t.Run()
+        t.Run()
+        Assert.IsType(Of CogPointMarker)(c.CogRecordDisplayInput.StaticGraphics(0))
+        Assert.Throws(Of ArgumentOutOfRangeException)(Function() c.CogRecordDisplayInput.StaticGraphics(1))
+        c.PMA_Inside = Nothing
+        Try
+            GetType(HC_PMA).GetMethod("Timer1_Tick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {Nothing, EventArgs.Empty})
+        Finally
+            c.PMA_Inside = editor
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CommonAngle_SetsAngleRange()
         Dim t As New CogPMAlignTool
         t.RunParams.ZoneAngle.Low = -0.1

@@ -54,6 +54,31 @@ Public Class PMAlignTests
     End Sub
 
     <Fact>
+    Public Sub GetPMAResults_SwapsThePoseMappedIntoTheNamedSpace_KeepsFractionsUnderCommaCulture()
+        Dim t = TrainedTool(0), fix As New CalibFix.CogFixtureTool With {.InputImage = t.InputImage}
+        fix.RunParams.UnfixturedFromFixturedTransform.TranslationX = 100
+        fix.Run()
+        t.InputImage = fix.OutputImage
+        t.InputImage.SelectedSpaceName = "."
+        t.Run()
+        Dim ok As Boolean, x, y, a As Double, n As Integer
+        Call New OtherFunction.GetPMAResults(New OtherFunction.PMAResultsInverseModle(OtherFunction.InverseModle_Enm.NoInverse, True)).GetPMAResults_Deg(t, ok, x, y, a, n, "Fixture")
+        Assert.Equal({110.0, 50.0}, {x, y})
+        t = TrainedTool(30)
+        t.RunParams.ZoneAngle.Low = -Math.PI / 4
+        t.RunParams.ZoneAngle.High = Math.PI / 4
+        t.Run()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Call New OtherFunction.GetPMAResults(New OtherFunction.PMAResultsInverseModle(OtherFunction.InverseModle_Enm.NoInverse, False)).GetPMAResults_Reg(t, ok, x, y, a, n)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal(0.523599, a)
+    End Sub
+
+    <Fact>
     Public Sub PMA_RecordMove_PutsResultRecordOnNewPoint()
         Dim t = TrainedTool(0), disp As New CogRecordDisplay With {.Size = New Size(300, 200)}
         t.Run()
