@@ -706,6 +706,8 @@ Public Module C_PinTu
                 End If
                 Dim cc As Control = sender
                 theRectanglePointInContrl_Start = New Point(e.X, e.Y)
+                ' The end starts on the start, so a press released without a drag boxes nothing.
+                theRectanglePointInContrl_End = theRectanglePointInContrl_Start
                 startPoint = cc.PointToScreen(theRectanglePointInContrl_Start)
 
             End If

@@ -59,9 +59,8 @@ Public Module C_PinTu_CVL
 
         Public Sub SetNewBasePoint_LocationNoTransform(ByVal LocationXY As Coord_T_Coord.Coord_XY, ByVal BasePointName As String)
             Dim theHC_CogCircle_CVL As HC_CogCircle_CVL = AllPointCvl_BasePoint(1) '这里直接取第二个点用于基准点
-            ' The label text is PointTypeNameInside, the type name most recently set by
-            ' SetNewPramInition.
-            theHC_CogCircle_CVL.SetInition(LocationXY, True, PointTypeNameInside)
+            ' The label text is the BasePointName passed in.
+            theHC_CogCircle_CVL.SetInition(LocationXY, True, BasePointName)
             theHC_CogCircle_CVL.Visable_HC(True)
             IsBasePoint_Created = True
         End Sub
@@ -380,8 +379,8 @@ Public Module C_PinTu_CVL
                         ' Draw_RecPic_Object's MouseUp handler runs before this one because it was
                         ' attached first, in SetPanel. It has already ended the drag, but the
                         ' control-coordinate corners are left in place for this test. The end
-                        ' corner changes only during a left-button Ctrl drag, so a Ctrl-click
-                        ' without moving reuses the last end corner.
+                        ' corner follows only a left-button Ctrl drag; each Ctrl press sets it to
+                        ' the start, so a Ctrl-click without moving selects nothing.
                         Dim RtnBoo As Boolean = IsPointInRectangle(PointDraw, Draw_RecPic_Object.theRectanglePointInContrl_Start, Draw_RecPic_Object.theRectanglePointInContrl_End)
                         If RtnBoo Then
                             theHC_CogCircle_CVL.Selected = False
@@ -849,6 +848,8 @@ Public Module C_PinTu_CVL
                 End If
                 Dim ctl As Control = CType(sender, Control)
                 theRectanglePointInContrl_Start = New Point(e.X, e.Y)
+                ' The end starts on the start, so a press released without a drag boxes nothing.
+                theRectanglePointInContrl_End = theRectanglePointInContrl_Start
                 startPoint = ctl.PointToScreen(theRectanglePointInContrl_Start) '设置矩形框开始点
 
             End If

@@ -132,7 +132,7 @@ Partial Class Form3PointToRect
         Me.rb3pointDrawRectBigger.Name = "rb3pointDrawRectBigger"
         Me.rb3pointDrawRectBigger.Size = New System.Drawing.Size(93, 18)
         Me.rb3pointDrawRectBigger.TabIndex = 6
-        Me.rb3pointDrawRectBigger.Text = "3点画矩形"
+        Me.rb3pointDrawRectBigger.Text = "3点画大矩形"
         Me.rb3pointDrawRectBigger.UseVisualStyleBackColor = False
         '
         'Form3PointToRect

@@ -195,6 +195,7 @@ Public Class Form3PointToRect
             RectSize.Y = 0.1
             Return
         End If
+        IsRunOK = True
 
         RectSize.X = P1P2L
         RectSize.Y = P2P3L
@@ -261,6 +262,12 @@ Public Class Form3PointToRect
                             Dim IsRunOK_Add As Boolean
                             Dim EorrStri_Add As String = ""
                             GetRcetPram(Me.PointAdd1, Me.PointAdd2, Point4_Add, RectCenter_AngleDegP3_To_P2_Add, RectSize_Add, Point4_AddView, IsRunOK_Add, EorrStri_Add)
+                            ' Coinciding points give no rectangle, so the preview is hidden and
+                            ' confirming will not report one.
+                            If IsRunOK_Add = False Then
+                                Me.CogRectangleAffine_Object.Visible = False
+                                Return
+                            End If
                             Me.CogRectangleAffine_Object.CenterX = RectCenter_AngleDegP3_To_P2_Add.X
                             Me.CogRectangleAffine_Object.CenterY = RectCenter_AngleDegP3_To_P2_Add.Y
                             Me.CogRectangleAffine_Object.SideXLength = RectSize_Add.X
@@ -283,9 +290,10 @@ Public Class Form3PointToRect
                             Me.CogLineSegment_P2P3.EndY = mouseY
 
 
-                            ' Below 0.01 pixel the width would be effectively zero, so the preview
-                            ' is hidden and confirming will not report a rectangle.
-                            If Me.CogLineSegment_P2P3.Length < 0.01 Then
+                            ' Below 0.01 pixel the width (or, for two clicks on one spot, the
+                            ' length) would be effectively zero, so the preview is hidden and
+                            ' confirming will not report a rectangle.
+                            If Me.CogLineSegment_P2P3.Length < 0.01 Or Coord_T_Coord.Coord_XY.GetLongOfTwoPoint(Me.PointAdd1, Me.PointAdd2) < 0.01 Then
                                 Me.CogRectangleAffine_Object.Visible = False
                                 Return
                             End If
@@ -521,7 +529,10 @@ Public Class Form3PointToRect
         Dim P1P2SlopeRate As Double = (y2 - y1) / (x2 - x1 + 0.001)
         Dim P1P2VerticalSlopeRate As Double = -1 / (P1P2SlopeRate + 0.001)
 
-        If AreaPlusMIns > 0 Then  '在高的下方
+        ' The first branch steps to smaller x along the perpendicular. That lies on the side of
+        ' sign (y2−y1) − (x2−x1)·P1P2VerticalSlopeRate, which flips with the direction of P1P2, so
+        ' the cross product is taken times it.
+        If AreaPlusMIns * ((y2 - y1) - (x2 - x1) * P1P2VerticalSlopeRate) > 0 Then  '在高的下方
             x3 = (x2 + x2 * P1P2VerticalSlopeRate ^ 2 - Math.Sqrt(LineLong ^ 2 + LineLong ^ 2 * P1P2VerticalSlopeRate ^ 2)) / (1 + P1P2VerticalSlopeRate ^ 2)
         Else
             x3 = (x2 + x2 * P1P2VerticalSlopeRate ^ 2 + Math.Sqrt(LineLong ^ 2 + LineLong ^ 2 * P1P2VerticalSlopeRate ^ 2)) / (1 + P1P2VerticalSlopeRate ^ 2)

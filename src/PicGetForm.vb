@@ -93,7 +93,9 @@ Public Class PicGetForm
     Private Sub Label(ByVal e As System.Windows.Forms.MouseEventArgs)
         '=============================
         '左上角字样
-        g.DrawString("按住鼠标左键不放选择截图区域", New Font("宋体", 10, FontStyle.Bold), Brushes.Black, e.X + 10, e.Y + 1)
+        Using HintFont As New Font("宋体", 10, FontStyle.Bold)
+            g.DrawString("按住鼠标左键不放选择截图区域", HintFont, Brushes.Black, e.X + 10, e.Y + 1)
+        End Using
         '=============================
     End Sub
     Private Sub Frm_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)  '鼠标按下
@@ -112,7 +114,6 @@ Public Class PicGetForm
         Select Case SHUBIAO   '鼠标是否改成十字样式
             Case 1
                 If SHUBIAO_CLICK = 1 Then
-                    Label(e)
                     ' Abs keeps the size positive when dragging up or left; for example, a start
                     ' of 100 and a cursor at 40 gives 61.
                     RcDraw.Width = Math.Abs(e.X - RcDraw.X - 1)
@@ -129,6 +130,8 @@ Public Class PicGetForm
                     End If
                     Pb.Invalidate(_RcDraw)
                     Pb.Refresh()
+                    ' The hint goes on after the refresh, which would otherwise paint over it.
+                    Label(e)
                 End If
         End Select
     End Sub
@@ -141,19 +144,22 @@ Public Class PicGetForm
                     RcDraw.Height = e.Y - RcDraw.Y
 
                     SHUBIAO_CLICK = 0
-                    ' Draw must run before the Dispose calls, because it reads the screen while
-                    ' the snapshot window is still shown.
+                    ' Draw must run before the Dispose calls, because it copies from the
+                    ' snapshot shown in Pb.
                     Draw()
+                    g.Dispose()
                     Dispose()
+                    Pb.Image.Dispose()
                     Frm.Dispose()
                 End If
         End Select
     End Sub
     Private Sub FormPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
-        Dim p As New Pen(Color.Red, ShowWidth)
-        p.DashStyle = Drawing2D.DashStyle.Dot
-        Dim g As Graphics = e.Graphics
-        g.DrawRectangle(p, _RcDraw)
+        Using p As New Pen(Color.Red, ShowWidth)
+            p.DashStyle = Drawing2D.DashStyle.Dot
+            Dim g As Graphics = e.Graphics
+            g.DrawRectangle(p, _RcDraw)
+        End Using
     End Sub
     Private Sub Draw()
         Try
@@ -170,10 +176,12 @@ Public Class PicGetForm
             ' A width or height of zero or less makes the Bitmap constructor throw, for example
             ' after a click with no drag. The empty Catch then leaves Bitmap_memory unchanged.
             Bitmap_memory = New Bitmap(SizeX_, SizeY_)
-            Dim gg As Graphics = Graphics.FromImage(Bitmap_memory)
-            ' Frm sits at 0,0 with no border and fills the primary screen, so Pb client
-            ' coordinates equal screen coordinates here.
-            gg.CopyFromScreen(PicX_ + 1, PixY_ + 1, 0, 0, Point_Frm_Size)
+            Using gg As Graphics = Graphics.FromImage(Bitmap_memory)
+                ' Pb shows the snapshot unscaled from its corner, so Pb client coordinates are
+                ' snapshot pixels. Copying from the snapshot, not the screen, leaves out the
+                ' outline that Refresh paints over the edge of the area.
+                gg.DrawImage(Pb.Image, New Rectangle(0, 0, SizeX_, SizeY_), New Rectangle(PicX_ + 1, PixY_ + 1, SizeX_, SizeY_), GraphicsUnit.Pixel)
+            End Using
 
         Catch ex As Exception
 

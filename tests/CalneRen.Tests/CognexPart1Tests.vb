@@ -64,6 +64,69 @@ Public Class CognexPart1Tests
         Assert.Equal("中心坐标:(60 ,40)", c.TipText)
     End Sub
 
+    <Runtime.InteropServices.StructLayout(Runtime.InteropServices.LayoutKind.Sequential)>
+    Private Structure XKeyEvent
+        Public type As Integer
+        Public serial As IntPtr
+        Public send_event As Integer
+        Public display, window, root, subwindow, time As IntPtr
+        Public x, y, x_root, y_root As Integer
+        Public state, keycode As UInteger
+        Public same_screen As Integer
+        <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=16)> Public pad As Long()
+    End Structure
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (name As IntPtr) As IntPtr
+    Private Declare Function XCloseDisplay Lib "libX11.so.6" (d As IntPtr) As Integer
+    Private Declare Function XKeysymToKeycode Lib "libX11.so.6" (d As IntPtr, keysym As IntPtr) As Byte
+    Private Declare Function XSendEvent Lib "libX11.so.6" (d As IntPtr, w As IntPtr, propagate As Boolean, mask As IntPtr, ByRef ev As XKeyEvent) As Integer
+
+    ''' <summary>Runs act with the left Ctrl key held down, pressed and released through the X server on c's window.</summary>
+    Private Shared Sub WithCtrl(c As Control, act As Action)
+        Dim key = Sub(down As Boolean)
+                      Dim d = XOpenDisplay(IntPtr.Zero)
+                      Dim ev As New XKeyEvent With {.type = If(down, 2, 3), .display = d, .window = c.Handle, .keycode = XKeysymToKeycode(d, New IntPtr(&HFFE3)), .same_screen = 1, .pad = New Long(15) {}}
+                      XSendEvent(d, c.Handle, True, New IntPtr(3), ev)
+                      XCloseDisplay(d)
+                      For i = 1 To 100
+                          Application.DoEvents()
+                          If My.Computer.Keyboard.CtrlKeyDown = down Then Exit For
+                          Threading.Thread.Sleep(10)
+                      Next
+                      Assert.Equal(down, My.Computer.Keyboard.CtrlKeyDown)
+                  End Sub
+        key(True)
+        Try
+            act()
+        Finally
+            key(False)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PinTuZhenLei_CVL_CtrlDragSelectsBoxedMarks_CtrlClickSelectsNone()
+        Dim f As New Form With {.StartPosition = FormStartPosition.Manual, .Location = Point.Empty, .Size = New Size(500, 300)}
+        Dim disp As New CogRecordDisplay With {.Size = New Size(400, 200), .Image = GreyImage(200, 100)}
+        f.Controls.Add(disp)
+        f.Show()
+        Dim marks As New ArrayList
+        For i = 0 To 12
+            marks.Add(New C_PinTu_CVL.HC_CogCircle_CVL(i, "Mark", disp) With {.Visible = False})
+        Next
+        Dim p As New C_PinTu_CVL.PinTuZhenLei_CVL(disp, marks, "Mark")
+        p.AddNewPointMark(New Coord_T_Coord.Coord_XY(30, 30))
+        p.AddNewPointMark(New Coord_T_Coord.Coord_XY(100, 60))
+        WithCtrl(disp, Sub()
+                           EditorTests.MouseAt(disp, "OnMouseDown", 10, 10)
+                           EditorTests.MouseAt(disp, "OnMouseMove", 60, 50)
+                           EditorTests.MouseAt(disp, "OnMouseUp", 60, 50)
+                           ' A click without a drag, whose spot and the last drag's end would box mark 2
+                           EditorTests.MouseAt(disp, "OnMouseDown", 140, 90)
+                           EditorTests.MouseAt(disp, "OnMouseUp", 140, 90)
+                       End Sub)
+        Assert.Equal({CogColorConstants.Blue, CogColorConstants.Red}, {marks(1).Color, marks(2).Color})
+        f.Dispose()
+    End Sub
+
     <Fact>
     Public Sub Vpp_ToolGroupSavedAndLoadedBack()
         Dim path = IO.Path.GetTempFileName()

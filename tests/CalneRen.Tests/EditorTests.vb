@@ -87,6 +87,57 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub Form3PointToRect_RectangleOnCursorSide_NoneFromCoincidingPoints()
+        Dim f As New Form3PointToRect, d = f.CogRecord3PointToRect
+        ' Clicks P1 and P2, moves to and clicks the third point, confirms
+        Dim DrawRect = Sub(p As Integer())
+                           InDialog(f, Sub() f.ShowForm_King(Picture()), Sub()
+                                                                             MouseAt(d, "OnMouseDown", p(0), p(1))
+                                                                             MouseAt(d, "OnMouseDown", p(2), p(3))
+                                                                             MouseAt(d, "OnMouseMove", p(4), p(5))
+                                                                             MouseAt(d, "OnMouseDown", p(4), p(5))
+                                                                             f.btSetOK.PerformClick()
+                                                                         End Sub)
+                       End Sub
+        ' P2 left of P1 on a flat line, then P2 above P1: the rectangle lies towards the cursor
+        DrawRect({140, 50, 40, 50, 40, 60})
+        Assert.Equal(1, f.DrawResult_0AllNG_1RectOK_2CircleOK)
+        Assert.Equal(65, f.CogRectangleAffine_Object.CenterY, 0)
+        DrawRect({40, 120, 40, 20, 50, 20})
+        Assert.Equal(1, f.DrawResult_0AllNG_1RectOK_2CircleOK)
+        Assert.Equal(55, f.CogRectangleAffine_Object.CenterX, 0)
+        ' The cursor left on P2, or P1 and P2 on one spot (also in the enlarged mode): no rectangle
+        DrawRect({40, 50, 140, 50, 140, 50})
+        Assert.Equal(0, f.DrawResult_0AllNG_1RectOK_2CircleOK)
+        DrawRect({40, 50, 40, 50, 140, 60})
+        Assert.Equal(0, f.DrawResult_0AllNG_1RectOK_2CircleOK)
+        f.rb3pointDrawRectBigger.Checked = True
+        DrawRect({40, 50, 40, 50, 140, 60})
+        Assert.Equal(0, f.DrawResult_0AllNG_1RectOK_2CircleOK)
+    End Sub
+
+    <Fact>
+    Public Sub PicGetForm_CapturesTheDraggedAreaWithoutItsOutline()
+        Dim f As New PicGetForm
+        f.Show()
+        Dim pb As PictureBox = f.GetType().GetField("Pb", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)
+        Dim shown As Bitmap = pb.Image.Clone()
+        Raise(pb, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 100, 80, 0))
+        Raise(pb, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 301, 201, 0))
+        Raise(pb, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 301, 201, 0))
+        Assert.True(f.IsDisposed)
+        Using b As Bitmap = f.Bitmap_memory
+            Assert.Equal(New Size(196, 116), b.Size)
+            For y = 0 To b.Height - 1
+                For x = 0 To b.Width - 1
+                    Assert.Equal(shown.GetPixel(101 + x, 81 + y).ToArgb(), b.GetPixel(x, y).ToArgb())
+                Next
+            Next
+        End Using
+        shown.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub FormTrainImageMask_WritesBrushAndShapeIntoPatternMask()
         Dim t As New CogPMAlignTool, f As New FormTrainImageMask
         t.Pattern.TrainImage = Picture()
