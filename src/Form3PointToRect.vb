@@ -304,14 +304,7 @@ Public Class Form3PointToRect
                             ' Here the width is 0.7 times the P2-to-cursor distance. Example: P1P2
                             ' = 100 and P2-cursor = 20 give sides 100.01 by 14.01. The 0.01 keeps
                             ' both sides non-zero.
-                            ' The first two clicks on one spot give no rectangle: the preview is
-                            ' hidden as above.
-                            Try
-                                GetP1P2P3P4_Coord_T_AngleCalss_VPPMAlign2GetLine.GetLine_RegionPoins(Me.PointAdd1, Me.PointAdd2, Me.CogLineSegment_P2P3.Length * Add_1_0_25, XY_ofP1P2)
-                            Catch ex As ApplicationException
-                                Me.CogRectangleAffine_Object.Visible = False
-                                Return
-                            End Try
+                            GetP1P2P3P4_Coord_T_AngleCalss_VPPMAlign2GetLine.GetLine_RegionPoins(Me.PointAdd1, Me.PointAdd2, Me.CogLineSegment_P2P3.Length * Add_1_0_25, XY_ofP1P2)
                             Me.CogRectangleAffine_Object.CenterX = XY_ofP1P2.X
                             Me.CogRectangleAffine_Object.CenterY = XY_ofP1P2.Y
                             Dim XY_oflengWid As New Coord_T_Coord.Coord_XY(Me.CogLineSegment_P1P2.Length + 0.01, Me.CogLineSegment_P2P3.Length * Add_1_0_25 + 0.01)

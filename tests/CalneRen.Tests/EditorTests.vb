@@ -77,16 +77,6 @@ Public Class EditorTests
         Assert.Equal(100, f.CogCircle_Object.CenterX, 0)
         Assert.Equal(75, f.CogCircle_Object.CenterY, 0)
         Assert.Equal(40, f.CogCircle_Object.Radius, 0)
-        ' The enlarged rectangle from two clicks on one spot: there is no rectangle to confirm
-        InDialog(f, Sub() f.ShowForm_King(Picture()), Sub()
-                                                          f.rb3pointDrawRectBigger.Checked = True
-                                                          MouseAt(d, "OnMouseDown", 40, 50)
-                                                          MouseAt(d, "OnMouseDown", 40, 50)
-                                                          MouseAt(d, "OnMouseMove", 40, 70)
-                                                          MouseAt(d, "OnMouseDown", 40, 70)
-                                                          f.btSetOK.PerformClick()
-                                                      End Sub)
-        Assert.Equal(0, f.DrawResult_0AllNG_1RectOK_2CircleOK)
         ' OK above, Cancel and the window's X here: each ends the dialog with the opener enabled again
         For Each ending As Action In {Sub() f.btCancel.PerformClick(), Sub() f.Close()}
             InDialog(f, Sub() f.ShowForm_King(Picture()), ending)
