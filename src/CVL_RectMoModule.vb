@@ -156,10 +156,10 @@ Public Module CVL_RectMoModule
         ''' exclusive.
         ''' </summary>
         Public Function IsPointInRectangle_Loncation(Point_LoncationInPic As Coord_T_Coord.Coord_XY) As Boolean
-            Dim LoncationMM As New Coord_T_Coord.Coord_XY
-            LoncationMM.X = Me.CenterX - (Me.SideXLength / 2)
-            LoncationMM.Y = Me.CenterY - (Me.SideYLength / 2)
-            Dim RectangleIn As New Rectangle(New Point(LoncationMM.X, LoncationMM.Y), New Size(SideXLength, SideYLength))
+            Dim LoncationPixel As New Coord_T_Coord.Coord_XY
+            LoncationPixel.X = Me.CenterX - (Me.SideXLength / 2)
+            LoncationPixel.Y = Me.CenterY - (Me.SideYLength / 2)
+            Dim RectangleIn As New Rectangle(New Point(LoncationPixel.X, LoncationPixel.Y), New Size(SideXLength, SideYLength))
             Dim PointIn As New Rectangle(New Point(Point_LoncationInPic.X, Point_LoncationInPic.Y), New Size(1, 1))
             If RectangleIn.IntersectsWith(PointIn) Then
                 Return True
@@ -182,10 +182,10 @@ Public Module CVL_RectMoModule
         ''' inverse.
         ''' </summary>
         Public Function GetMeLocation() As Point
-            Dim LoncationMM As New Point
-            LoncationMM.X = Me.CenterX - (Me.SideXLength / 2)
-            LoncationMM.Y = Me.CenterY - (Me.SideYLength / 2)
-            Return LoncationMM
+            Dim LoncationPixel As New Point
+            LoncationPixel.X = Me.CenterX - (Me.SideXLength / 2)
+            LoncationPixel.Y = Me.CenterY - (Me.SideYLength / 2)
+            Return LoncationPixel
         End Function
 
         Public Sub SetMeLocation(Location_in As Point)

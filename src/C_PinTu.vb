@@ -105,14 +105,14 @@ Public Module C_PinTu
             Item_SelectNothing.Text = "B3、取消选择"
             Item_Delete.Text = "B4、删除选择"
             Me.Item_DeleteAll1PasteAndMark.Text = "B6、删除全部：贴合点和Mark点"
-            Dim color1 As Color = Color.DarkGray
-            Me.Item_Note1.BackColor = color1
-            Me.Item_SelectAll.BackColor = color1
-            Me.Item_SelectInvent.BackColor = color1
-            Me.Item_SelectNothing.BackColor = color1
-            Me.Item_Delete.BackColor = color1
-            Me.Item_DeleteAllNowContrl.BackColor = color1
-            Me.Item_DeleteAll1PasteAndMark.BackColor = color1
+            Dim theColor As Color = Color.DarkGray
+            Me.Item_Note1.BackColor = theColor
+            Me.Item_SelectAll.BackColor = theColor
+            Me.Item_SelectInvent.BackColor = theColor
+            Me.Item_SelectNothing.BackColor = theColor
+            Me.Item_Delete.BackColor = theColor
+            Me.Item_DeleteAllNowContrl.BackColor = theColor
+            Me.Item_DeleteAll1PasteAndMark.BackColor = theColor
 
             ' Each insert goes at the next index, so the custom items end up at the top of the
             ' menu in the order listed, above the built-in ones.
@@ -235,8 +235,8 @@ Public Module C_PinTu
                         ' with the box corners, which Draw_RecPic records in the same control
                         ' coordinates.
                         Dim p As Point = Coghccircle.GetLocationInForm()
-                        Dim r3 As Boolean = IsPointInRectangle(p, Me.Draw_RecPic_Object.theRectanglePointInContrl_Start, Me.Draw_RecPic_Object.theRectanglePointInContrl_End)
-                        If r3 = True Then
+                        Dim RtnBoo As Boolean = IsPointInRectangle(p, Me.Draw_RecPic_Object.theRectanglePointInContrl_Start, Me.Draw_RecPic_Object.theRectanglePointInContrl_End)
+                        If RtnBoo = True Then
                             ' This clears VisionPro's own selection outline. Colour alone marks
                             ' the selection made with the box.
                             Coghccircle.Selected = False 'False 没有矩形蓝框
@@ -259,7 +259,6 @@ Public Module C_PinTu
         ''' </summary>
         Public Function IsPointInRectangle(ByVal mousePoint As Point, ByVal startPoint As Point, ByVal endPoint As Point) As Boolean
             Dim Result As Boolean = False
-            Dim temp3 As New Point(startPoint.X, endPoint.Y)
             If (endPoint.X > startPoint.X) And (endPoint.Y > startPoint.Y) Then
                 If mousePoint.X >= startPoint.X And mousePoint.X <= endPoint.X Then
                     If mousePoint.Y >= startPoint.Y Then
@@ -314,8 +313,8 @@ Public Module C_PinTu
             ' With nothing blue, the user can choose to have every visible point selected or to
             ' abort.
             If blueCount < 1 Then
-                Dim result11 As DialogResult = MessageBox.Show("你选择的阵列的点为0个，无法阵列添加！" & Chr(10) & Chr(13) & Chr(10) & "选择 是  ：帮你选择全部，并阵列" & Chr(10) & "选择 否 ：会取消阵列", "请选择操作方式：", MessageBoxButtons.YesNo)
-                If result11 = Windows.Forms.DialogResult.Yes Then
+                Dim RtnSelectAll As DialogResult = MessageBox.Show("你选择的阵列的点为0个，无法阵列添加！" & Chr(10) & Chr(13) & Chr(10) & "选择 是  ：帮你选择全部，并阵列" & Chr(10) & "选择 否 ：会取消阵列", "请选择操作方式：", MessageBoxButtons.YesNo)
+                If RtnSelectAll = Windows.Forms.DialogResult.Yes Then
                     '选择全部
                     For Each Item As C_PinTu.HC_CogCircle In AllPointMarkPoint
                         If Item.Visible = True Then
@@ -343,30 +342,30 @@ Public Module C_PinTu
 
             '上面执行完毕后才执行这一句
 
-            Dim p11 As New Coord_T_Coord.Coord_XY '基准点
+            Dim Point_Start As New Coord_T_Coord.Coord_XY '基准点
             ' BaseNumber is used directly as a list index. That circle does not have to be
             ' selected; only its centre sets the step.
             Dim c As C_PinTu.HC_CogCircle = AllPointMarkPoint.Item(BaseNumber)
-            p11.X = c.CenterX
-            p11.Y = c.CenterY
+            Point_Start.X = c.CenterX
+            Point_Start.Y = c.CenterY
 
-            Dim p22 As New Coord_T_Coord.Coord_XY(MouseDownPoint.X, MouseDownPoint.Y) '方向点
+            Dim Point_End As New Coord_T_Coord.Coord_XY(MouseDownPoint.X, MouseDownPoint.Y) '方向点
 
             ' The offset is rounded to three decimals before dividing, through a string that is
             ' converted straight back. For example, base (100, 50), click (400.12345, 50) and
             ' CopyCounts 3 give a step of 300.123 / 3 = 100.041 in X and 0 in Y, so the base
             ' circle's last copy lands on the clicked point.
-            Dim pp0011 As Double = ((p22.X - p11.X).ToString("0.000") / CopyCounts)
-            Dim pp0022 As Double = ((p22.Y - p11.Y).ToString("0.000") / CopyCounts)
+            Dim PlusX As Double = ((Point_End.X - Point_Start.X).ToString("0.000") / CopyCounts)
+            Dim PlusY As Double = ((Point_End.Y - Point_Start.Y).ToString("0.000") / CopyCounts)
             '从BaseNumber开始 全部遍历所有添加
             For j As Integer = 1 To CopyCounts
                 For i As Integer = 1 To AllPointMarkPoint.Count - 1 'Mark点的索引从1开始，0是预留的
                     Dim c1 As HC_CogCircle = AllPointMarkPoint.Item(i)
                     If c1.Visible = True And c1.Color = SelectColor Then '只对选择的进行阵列 
                         Dim blueCount1 As Integer
-                        Dim c2 As New Coord_T_Coord.Coord_XY
-                        c2.X = c1.CenterX + pp0011 * j
-                        c2.Y = c1.CenterY + pp0022 * j
+                        Dim Coord_XY_AddIncrease As New Coord_T_Coord.Coord_XY
+                        Coord_XY_AddIncrease.X = c1.CenterX + PlusX * j
+                        Coord_XY_AddIncrease.Y = c1.CenterY + PlusY * j
 
 
                         '添加之前检测当前显示的数量是否超过最高点的数量，当前最高Num序号
@@ -385,7 +384,7 @@ Public Module C_PinTu
                             Exit Sub
                         End If
 
-                        Me.AddNewPointMark(c2)
+                        Me.AddNewPointMark(Coord_XY_AddIncrease)
                     End If
                 Next
             Next
@@ -592,8 +591,8 @@ Public Module C_PinTu
             Me.cross.SizeInScreenPixels = 20
             Me.cross.LineWidthInScreenPixels = 2
 
-            Dim index451 As Integer = Me.DisplayIn.InteractiveGraphics.FindItem("十字架" & Me.GroupName, CogDisplayZOrderConstants.Back)
-            If (index451 = -1) Then
+            Dim indexCross As Integer = Me.DisplayIn.InteractiveGraphics.FindItem("十字架" & Me.GroupName, CogDisplayZOrderConstants.Back)
+            If (indexCross = -1) Then
                 Me.DisplayIn.InteractiveGraphics.Add(cross, "十字架" & Me.GroupName, True)
             Else
                 Me.DisplayIn.InteractiveGraphics.Remove("十字架" & Me.GroupName)
@@ -609,8 +608,8 @@ Public Module C_PinTu
             ' centre.
             Me.SetTextLocation(New Point(LocationXY.X, LocationXY.Y))
             Me.cogLable.Alignment = Cognex.VisionPro.CogGraphicLabelAlignmentConstants.TopLeft
-            Dim index351 As Integer = Me.DisplayIn.InteractiveGraphics.FindItem("文字" & Me.GroupName, CogDisplayZOrderConstants.Back)
-            If (index351 = -1) Then
+            Dim indexLabel As Integer = Me.DisplayIn.InteractiveGraphics.FindItem("文字" & Me.GroupName, CogDisplayZOrderConstants.Back)
+            If (indexLabel = -1) Then
                 Me.DisplayIn.InteractiveGraphics.Add(Me.cogLable, "文字" & Me.GroupName, True)
             Else
                 Me.DisplayIn.InteractiveGraphics.Remove("文字" & Me.GroupName)

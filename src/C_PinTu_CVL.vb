@@ -406,8 +406,6 @@ Public Module C_PinTu_CVL
         Public Function IsPointInRectangle(ByVal mousePoint As Point, ByVal startPoint As Point, ByVal endPoint As Point) As Boolean
             Dim RtnBoo As Boolean = False
 
-            Dim point0 As Point = New Point(startPoint.X, endPoint.Y)
-
             '从左上开始
             If endPoint.X > startPoint.X AndAlso endPoint.Y > startPoint.Y Then
                 If mousePoint.X >= startPoint.X AndAlso mousePoint.X <= endPoint.X AndAlso mousePoint.Y >= startPoint.Y AndAlso mousePoint.Y <= endPoint.Y Then
@@ -866,8 +864,8 @@ Public Module C_PinTu_CVL
                 endPoint = CType(sender, Control).PointToScreen(theRectanglePointInContrl_End) '获取矩形框的最终大小
 
                 '做下面的判定只是为了处理当鼠标往前移动的时候，矩形框也就是往前缩小的情况
-                Dim x As Int32 = endPoint.X - startPoint.X
-                Dim y As Int32 = endPoint.Y - startPoint.Y
+                Dim width As Int32 = endPoint.X - startPoint.X
+                Dim height As Int32 = endPoint.Y - startPoint.Y
 
                 '正常选同
                 If startPoint.X > endPoint.X Then
@@ -875,7 +873,7 @@ Public Module C_PinTu_CVL
                 Else
                     IsSelect_Right_AddOne = True
                 End If
-                theRectangle = New Rectangle(startPoint.X, startPoint.Y, x, y)
+                theRectangle = New Rectangle(startPoint.X, startPoint.Y, width, height)
                 Panel_Temp.Refresh()
                 ControlPaint.DrawReversibleFrame(theRectangle, TempBackColor, FrameStyle.Thick)
             End If
