@@ -24,9 +24,9 @@ Partial Public Class HC_PMA
         UnKnow = -1
     End Enum
     ''' <summary>
-    ''' -1 is UnKnow, so no draw type is set at start.
+    ''' No draw type is set at start.
     ''' </summary>
-    Private DrawTypeInside As DrawTypeEnumInside = -1
+    Private DrawTypeInside As DrawTypeEnumInside = DrawTypeEnumInside.UnKnow
 
     Public HC_IsExChangAxisXY_Inside As Boolean = False
     Public HC_IsAxisXDirInventInside As Boolean = False

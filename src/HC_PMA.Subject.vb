@@ -90,7 +90,7 @@ Partial Public Class HC_PMA
         DisplayMeasureInput = New DisplayMeaserLine(cbMeasure, CogRecordDisplayInput, CogRecordDisplayInput.Location, CogRecordDisplayInput.Size, 1, False)
 
         Dim CogDisplayTrain_ContextMenuStrip As New DisplayContrlSub.CogDisplay_ContextMenuStrip(CogDisplayTrain, False)
-        Dim CogDisplay_Pattern_ContextMenuStrip = New DisplayContrlSub.CogDisplay_ContextMenuStrip(CogRecordDisplayInput, True)
+        Dim CogRecordDisplayInput_ContextMenuStrip = New DisplayContrlSub.CogDisplay_ContextMenuStrip(CogRecordDisplayInput, True)
     End Sub
 
     ''' <summary>
@@ -104,13 +104,13 @@ Partial Public Class HC_PMA
             CrossType = New CogPointMarker
             CrossType.SizeInScreenPixels = 605
 
-            Dim Row_Center As Double
-            Dim Column_Center As Double
+            Dim CenterX As Double
+            Dim CenterY As Double
             ' Maps the image centre from the selected space into the display's root space. For a
             ' 640x480 image the point (320, 240) is mapped, and the first output becomes X.
-            CogDisplayT.GetTransform(CogDisplayT.Image.SelectedSpaceName, CogDisplayT.UserPixelTree.RootName).MapPoint(CogDisplayT.Image.Width / 2, CogDisplayT.Image.Height / 2, Row_Center, Column_Center)
-            CrossType.X = Row_Center
-            CrossType.Y = Column_Center
+            CogDisplayT.GetTransform(CogDisplayT.Image.SelectedSpaceName, CogDisplayT.UserPixelTree.RootName).MapPoint(CogDisplayT.Image.Width / 2, CogDisplayT.Image.Height / 2, CenterX, CenterY)
+            CrossType.X = CenterX
+            CrossType.Y = CenterY
             ' The marker of the previous call is removed, so the display holds one crosshair.
             CogRecordDisplay_DeleteText(CogDisplayT, "CrossDisplay")
             CogDisplayT.StaticGraphics.Add(CrossType, "CrossDisplay")
@@ -142,10 +142,10 @@ Partial Public Class HC_PMA
                 If (Me.chebAutoImage.Checked = True) Then
                     Me.CogRecordDisplayInput.Fit()
                 End If
-                Dim cogimage As New Cognex.VisionPro.Implementation.CogRecord
+                Dim EmptyRecord As New Cognex.VisionPro.Implementation.CogRecord
                 ' An empty record drops the previous run's graphics, which belong to the old
                 ' image.
-                Me.CogRecordDisplayInput.Record = cogimage
+                Me.CogRecordDisplayInput.Record = EmptyRecord
             End If
         End If
 

@@ -28,8 +28,7 @@ Public Class PMA_RecordMove
         ' before X, so this is Y=10, X=30.
         If PMA_Soure.Results.Count < 1 Then '如果什么都没有，连形状都没有。
             DeleteRecord(DisplaysObject, "PMA_Record_ResultsFeatures")
-            Dim s0Str As String = "未找到匹配特征！"
-            SetDisText(s0Str, DisplaysObject, "SetDisTextcogLable", 10, 30)
+            SetDisText("未找到匹配特征！", DisplaysObject, "SetDisTextcogLable", 10, 30)
             Exit Sub
         End If
         ' The label is cleared as soon as a match exists, so it never stays next to a found
@@ -112,8 +111,7 @@ Public Class PMA_RecordMove
         If PMA_Soure.Results Is Nothing Then Exit Sub
         If PMA_Soure.Results.Count < 1 Then '如果什么都没有，连形状都没有。
             DeleteRecord(DisplaysObject, "PMA_Record_ResultsFeatures")
-            Dim s0Str As String = "未找到匹配特征！"
-            SetDisText(s0Str, DisplaysObject, "SetDisTextcogLable", 10, 30)
+            SetDisText("未找到匹配特征！", DisplaysObject, "SetDisTextcogLable", 10, 30)
             Exit Sub
         End If
         DeleteText(DisplaysObject, "SetDisTextcogLable")

@@ -44,8 +44,7 @@ Public Class PMA_TrainRecordMove
         If (PMA0.Results.Count < 1) Then
             DeleteRecord(DisplaysObject, "PMA_TrainRecordMove")
 
-            Dim TextString As String = "未找到匹配特征！"
-            SetDisText(TextString, DisplaysObject, "SetDisTextcogLable", 10, 30)
+            SetDisText("未找到匹配特征！", DisplaysObject, "SetDisTextcogLable", 10, 30)
             PMA0.Dispose()
             Exit Sub
         End If
@@ -54,9 +53,9 @@ Public Class PMA_TrainRecordMove
         DeleteText(DisplaysObject, "SetDisTextcogLable")
 
         Dim Temp_PMAResults As New OtherFunction.GetPMAResults(OutPutInverseModle_In)
-        Dim bool1 As Boolean
-        Dim int1 As Integer
-        Temp_PMAResults.GetPMAResults_Deg(PMA0, bool1, PMA_ResultXYA_deg.X, PMA_ResultXYA_deg.Y, PMA_ResultXYA_deg.A, int1, "")
+        Dim tmpFound As Boolean
+        Dim tmpNumFeat As Integer
+        Temp_PMAResults.GetPMAResults_Deg(PMA0, tmpFound, PMA_ResultXYA_deg.X, PMA_ResultXYA_deg.Y, PMA_ResultXYA_deg.A, tmpNumFeat, "")
         tmpRecord = PMA0.Results(0).CreateResultGraphics(CType(82, CogPMAlignResultGraphicConstants))
         tmpRecord.Interactive = True
         tmpRecord.GraphicDOFEnable = GraphicDOFEnable_In
@@ -113,18 +112,18 @@ Public Class PMA_TrainRecordMove
     ''' <param name="DisplaysObject">要操作的显示控件</param>
     ''' <param name="TextGroundName">需要操作的字符串元素名称</param>
     Private Sub DeleteText(ByVal DisplaysObject As CogRecordDisplay, ByVal TextGroundName As String)
-        Dim int1 As Integer
-        int1 = DisplaysObject.StaticGraphics.ZOrderGroups.IndexOf(TextGroundName)
-        If (int1 = -1) Then Exit Sub
+        Dim index As Integer
+        index = DisplaysObject.StaticGraphics.ZOrderGroups.IndexOf(TextGroundName)
+        If (index = -1) Then Exit Sub
 
         DisplaysObject.StaticGraphics.Remove(TextGroundName)
     End Sub
 
     ''' <summary>删除Record 元素</summary>
     Private Sub DeleteRecord(ByVal DisplaysObject As CogRecordDisplay, ByVal RecordGroundName As String)
-        Dim num_TmpIndex As Integer
-        num_TmpIndex = DisplaysObject.InteractiveGraphics.FindItem(RecordGroundName, CogDisplayZOrderConstants.Back)
-        If (num_TmpIndex = -1) Then Exit Sub
+        Dim index As Integer
+        index = DisplaysObject.InteractiveGraphics.FindItem(RecordGroundName, CogDisplayZOrderConstants.Back)
+        If (index = -1) Then Exit Sub
 
         DisplaysObject.InteractiveGraphics.Remove(RecordGroundName)
     End Sub
