@@ -27,7 +27,7 @@ Partial Public Module Coord_T_Coord
 
 		Public HeadCenterIn_T As New Coord_XY '涂胶头的中心点，在T相对坐标系上。
 		Public HeadCenter_X0_In_M As New Coord_XY '涂胶头的0中心点，在机器绝对坐标系上。
-		Private Tempaaa_Inside As New HC_OneCoordChang
+		Private OneCoordChang_Inside As New HC_OneCoordChang
 
 		''' <summary>
 		''' 四点一直线所需要存储的几个参数，所用的  转换方法

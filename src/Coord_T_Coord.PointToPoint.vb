@@ -361,7 +361,7 @@ Partial Public Module Coord_T_Coord
             Dim ccd_c_reg As Double = ChangAngleDegToReg(PointTrig_Coord_AngleDegC)
 
             '得到触发点在CCD坐标系中的坐标值
-            PointInFlyTrigPointAndC0_CcdResult_M = Tempaaa_Inside.Get_After_Coord(New Coord_XY(BiziWorkingPoit.X, BiziWorkingPoit.Y), -1 * ccd_c_reg, UpSuctionTrigPositinoCenterInM_inside)
+            PointInFlyTrigPointAndC0_CcdResult_M = OneCoordChang_Inside.Get_After_Coord(New Coord_XY(BiziWorkingPoit.X, BiziWorkingPoit.Y), -1 * ccd_c_reg, UpSuctionTrigPositinoCenterInM_inside)
         End Sub
         Public Sub GetGotoCenterCoord(ByVal TpCcdResult_M_TwoAngleIsDeg As CCDResultTP_WithAxisX _
                                           , ByRef Out_IsEorr As Boolean _

@@ -138,13 +138,13 @@ Partial Public Module Coord_T_Coord
                 MessageBox.Show("上相机拍照第2参数数据不设置，请先调用Up_2SetPram2 函数设置参数！")
                 Exit Sub
             End If
-            Dim Down3Root As New HC_TwoCoord_NG_OK
-            Down3Root.Root_Of_FunctionWith_k(Up_Tno_1, Up_Axis_now1, Up_Tno_2, Up_Axis_now2)
-            SinAngle = Down3Root.Get_SinAngle
-            CosAngel = Down3Root.Get_CosAngle
-            Kvalue = Down3Root.Get_K
-            EorrValue = Down3Root.GetEorrIsOk
-            Angle_Deg = Down3Root.Get_Angle_Deg
+            Dim Up3Root As New HC_TwoCoord_NG_OK
+            Up3Root.Root_Of_FunctionWith_k(Up_Tno_1, Up_Axis_now1, Up_Tno_2, Up_Axis_now2)
+            SinAngle = Up3Root.Get_SinAngle
+            CosAngel = Up3Root.Get_CosAngle
+            Kvalue = Up3Root.Get_K
+            EorrValue = Up3Root.GetEorrIsOk
+            Angle_Deg = Up3Root.Get_Angle_Deg
         End Sub
 
         Private Up_Tno_1 As Coord_XY            ' Old机械坐标点1，，（机械走到到，然后拍照）

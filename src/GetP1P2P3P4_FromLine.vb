@@ -70,8 +70,8 @@ Public Class GetP1P2P3P4_FromLine
         ' the line. The False pass fills Rect_P3 and Rect_P4 on the other side. Example:
         ' Point1(0,0), Point2(10,0), width 5 gives P1 about (-0.005,5), P2 (9.995,5), P3
         ' (10.005,-5), P4 (0.005,-5).
-        Get_P4AAAA(Point1, Point2, Rect_Width, True, Rect_P2, Rect_P1, RectCenter_AngleDegX_To_Y_out)
-        Get_P4AAAA(Point1, Point2, Rect_Width, False, Rect_P3, Rect_P4, RectCenter_AngleDegP3_To_P2_out)
+        Get_P3P4_OneSide(Point1, Point2, Rect_Width, True, Rect_P2, Rect_P1, RectCenter_AngleDegX_To_Y_out)
+        Get_P3P4_OneSide(Point1, Point2, Rect_Width, False, Rect_P3, Rect_P4, RectCenter_AngleDegP3_To_P2_out)
         ' Only the angle of the second pass is returned. The first pass's centre and angle are
         ' discarded.
         AngleOUT = RectCenter_AngleDegP3_To_P2_out.A
@@ -83,7 +83,7 @@ Public Class GetP1P2P3P4_FromLine
     ''' <param name="Point2">直线上的第几个点（xy）</param>
     ''' <param name="Rect_Width">矩形的近似宽度</param>
     ''' <param name="RectIsInP1P2_LeftOrRight">矩形取p1p2的左还是右</param>
-    Private Sub Get_P4AAAA(ByVal Point1 As Coord_XY,
+    Private Sub Get_P3P4_OneSide(ByVal Point1 As Coord_XY,
                         ByVal Point2 As Coord_XY,
                         ByVal Rect_Width As Double,
                         ByVal RectIsInP1P2_LeftOrRight As Boolean,
@@ -180,9 +180,9 @@ Public Class GetP1P2P3P4_FromLine
             ' above.
             RectCenter_AngleDegP3_To_P2.X = (x1 + x2 + x3 + x4) / 4
             RectCenter_AngleDegP3_To_P2.Y = (y1 + y2 + y3 + y4) / 4
-            Dim RectCenterTo_Point2_A As Coord_XYA = New Coord_XYA
-            PointPoint_ToPointAngle(Point3, Point2, RectCenterTo_Point2_A)
-            RectCenter_AngleDegP3_To_P2.A = RectCenterTo_Point2_A.A - 90
+            Dim Point3To_Point2_A As Coord_XYA = New Coord_XYA
+            PointPoint_ToPointAngle(Point3, Point2, Point3To_Point2_A)
+            RectCenter_AngleDegP3_To_P2.A = Point3To_Point2_A.A - 90
         End If
     End Sub
 
