@@ -282,19 +282,19 @@ Partial Public Module Coord_T_Coord
 
             BigSmallToPCB_Bili = CurrentMarkLong / PCBMarkLong
             '修正值缩小胀缩比例试凑用状况… 复位
-            Dim RepairCoordAddGoBackSee_Fixed As RepairCoord
+            Dim RepairCoord_Fixed As RepairCoord
 
             ' Unlike the back-see methods, no back-see repair is added on this path.
-            RepairCoordAddGoBackSee_Fixed = New RepairCoord(RepairCoord_In_WL.X, RepairCoord_In_WL.Y, RepairCoord_In_WL.A_Deg)
+            RepairCoord_Fixed = New RepairCoord(RepairCoord_In_WL.X, RepairCoord_In_WL.Y, RepairCoord_In_WL.A_Deg)
 
             If BigSmallToPCB_Bili <> 0 And IsRepairCoordUseBili_flag_inside = True Then
-                RepairCoordAddGoBackSee_Fixed.X = RepairCoordAddGoBackSee_Fixed.X / BigSmallToPCB_Bili
-                RepairCoordAddGoBackSee_Fixed.Y = RepairCoordAddGoBackSee_Fixed.Y / BigSmallToPCB_Bili
+                RepairCoord_Fixed.X = RepairCoord_Fixed.X / BigSmallToPCB_Bili
+                RepairCoord_Fixed.Y = RepairCoord_Fixed.Y / BigSmallToPCB_Bili
             End If
 
             ' Passes the repair already scaled, so the next method adds it to the CAD point
             ' without scaling again.
-            GetPasteAxisCoordMustInsideAndNoBigSmall_TnoOld(Mark1CCDPram_Tno, Mark2CCDPram_Tno, PastePointWL_In, RepairCoordAddGoBackSee_Fixed, CCDResultTP_Old_In, BackSeeModle, MathResultHc)
+            GetPasteAxisCoordMustInsideAndNoBigSmall_TnoOld(Mark1CCDPram_Tno, Mark2CCDPram_Tno, PastePointWL_In, RepairCoord_Fixed, CCDResultTP_Old_In, BackSeeModle, MathResultHc)
 
         End Sub
         Private Sub GetPasteAxisCoord_JustCAD_JustInside_T_M(ByVal Mark1CCDPram_T As CCDResultMark,
@@ -322,18 +322,18 @@ Partial Public Module Coord_T_Coord
 
             BigSmallToPCB_Bili = CurrentMarkLong / PCBMarkLong
             '修正值缩小胀缩比例试凑用状况… 复位
-            Dim RepairCoordAddGoBackSee_Fixed As RepairCoord
+            Dim RepairCoord_Fixed As RepairCoord
 
-            RepairCoordAddGoBackSee_Fixed = New RepairCoord(RepairCoord_In_WL.X, RepairCoord_In_WL.Y, RepairCoord_In_WL.A_Deg)
+            RepairCoord_Fixed = New RepairCoord(RepairCoord_In_WL.X, RepairCoord_In_WL.Y, RepairCoord_In_WL.A_Deg)
 
             If BigSmallToPCB_Bili <> 0 And IsRepairCoordUseBili_flag_inside = True Then
-                RepairCoordAddGoBackSee_Fixed.X = RepairCoordAddGoBackSee_Fixed.X / BigSmallToPCB_Bili
-                RepairCoordAddGoBackSee_Fixed.Y = RepairCoordAddGoBackSee_Fixed.Y / BigSmallToPCB_Bili
+                RepairCoord_Fixed.X = RepairCoord_Fixed.X / BigSmallToPCB_Bili
+                RepairCoord_Fixed.Y = RepairCoord_Fixed.Y / BigSmallToPCB_Bili
             End If
 
             ' Passes the repair already scaled, so the next method adds it to the CAD point
             ' without scaling again.
-            GetPasteAxisCoordMustInsideAndNoBigSmall_T_M(Mark1CCDPram_T, Mark2CCDPram_T, PastePointWL_In, RepairCoordAddGoBackSee_Fixed, CCDResultTP_M_In, BackSeeModle, Out_MathResult)
+            GetPasteAxisCoordMustInsideAndNoBigSmall_T_M(Mark1CCDPram_T, Mark2CCDPram_T, PastePointWL_In, RepairCoord_Fixed, CCDResultTP_M_In, BackSeeModle, Out_MathResult)
         End Sub
 
         Private Sub GetPasteAxisCoordMustInsideAndNoBigSmall_TnoOld(ByVal Mark1CCDPram_Tno As CCDResultMark,
@@ -344,11 +344,11 @@ Partial Public Module Coord_T_Coord
                                     ByVal BackSeeModle As HC_MachineSystemBackSeeMod,
                                     ByRef Out_MathResult As MathResultHc)
             ' Corrected paste point is the CAD paste point plus the repair, which has already been
-            ' scaled by the caller. The name mentions back-see, but no back-see term is included
-            ' here.
-            Dim RepairCoordWL_AddGoBackSee_Fixed As New RepairCoord(PastePointWL_In.WL_X + RepairCoord_In.X, PastePointWL_In.WL_Y + RepairCoord_In.Y, PastePointWL_In.WL_A + RepairCoord_In.A_Deg)
+            ' scaled by the caller. No back-see term is included here.
+
+            Dim PastePointAfterRepairWL As New RepairCoord(PastePointWL_In.WL_X + RepairCoord_In.X, PastePointWL_In.WL_Y + RepairCoord_In.Y, PastePointWL_In.WL_A + RepairCoord_In.A_Deg)
             Dim PasteX_WL, PasteY_WL, PasteA_WL_Rad As Double
-            With RepairCoordWL_AddGoBackSee_Fixed
+            With PastePointAfterRepairWL
                 PasteX_WL = .X
                 PasteY_WL = .Y
                 PasteA_WL_Rad = .A_Deg * PI / 180
@@ -429,9 +429,9 @@ Partial Public Module Coord_T_Coord
                                     ByRef Out_MathResult As MathResultHc)
             ' Corrected paste point is the CAD paste point plus the repair, which has already been
             ' scaled by the caller.
-            Dim RepairCoordWL_AddGoBackSee_Fixed As New RepairCoord(PastePointWL_In.WL_X + RepairCoord_In.X, PastePointWL_In.WL_Y + RepairCoord_In.Y, PastePointWL_In.WL_A + RepairCoord_In.A_Deg)
+            Dim PastePointAfterRepairWL As New RepairCoord(PastePointWL_In.WL_X + RepairCoord_In.X, PastePointWL_In.WL_Y + RepairCoord_In.Y, PastePointWL_In.WL_A + RepairCoord_In.A_Deg)
             Dim PasteX_WL, PasteY_WL, PasteA_WL_Rad As Double
-            With RepairCoordWL_AddGoBackSee_Fixed
+            With PastePointAfterRepairWL
                 PasteX_WL = .X
                 PasteY_WL = .Y
                 PasteA_WL_Rad = .A_Deg * PI / 180

@@ -177,10 +177,10 @@ Partial Public Module Coord_T_Coord
                                                           , MarkTwo_AxisP0_M)
             ' The measured paste point is mapped back into the design frame. The paste point
             ' handed on takes X and Y from this and keeps the input's WL_A angle.
-            Dim MarkTwo_AxisP0_AfterM As Coord_XY = MarkCoordChang.GetPoit_OKToNGWithK_WithAB(PtP_PastePointCCD_Result_AxisP0)
+            Dim PastePointInWL As Coord_XY = MarkCoordChang.GetPoit_OKToNGWithK_WithAB(PtP_PastePointCCD_Result_AxisP0)
 
 
-            Call GetPasteAxisCoord_JustCAD_JustInside_TnoOld(Mark1CCDPram_Tno, Mark2CCDPram_Tno, New PastePointWL(MarkTwo_AxisP0_AfterM.X, MarkTwo_AxisP0_AfterM.Y, PastePointWL_In.WL_A), RepairCoord_In_WL, CCDResultTP_Old_In, BackSeeModle, Out_MathResult)
+            Call GetPasteAxisCoord_JustCAD_JustInside_TnoOld(Mark1CCDPram_Tno, Mark2CCDPram_Tno, New PastePointWL(PastePointInWL.X, PastePointInWL.Y, PastePointWL_In.WL_A), RepairCoord_In_WL, CCDResultTP_Old_In, BackSeeModle, Out_MathResult)
         End Sub
 
 
@@ -231,8 +231,8 @@ Partial Public Module Coord_T_Coord
                                                           , MarkOne_AxisP0_M _
                                                           , New Coord_XY(Mark2CCDPram_T.MarkWL_X, Mark2CCDPram_T.MarkWL_Y) _
                                                           , MarkTwo_AxisP0_M)
-            Dim MarkTwo_AxisP0_AfterM As Coord_XY = MarkCoordChang.GetPoit_OKToNGWithK_WithAB(PtP_PastePointCCD_Result_AxisP0)
-            Call GetPasteAxisCoord_JustCAD_JustInside_T_M(Mark1CCDPram_T, Mark2CCDPram_T, New PastePointWL(MarkTwo_AxisP0_AfterM.X, MarkTwo_AxisP0_AfterM.Y, PastePointWL_In.WL_A), RepairCoord_In_WL, CCDResultTP_M_In, BackSeeModle, Out_MathResult)
+            Dim PastePointInWL As Coord_XY = MarkCoordChang.GetPoit_OKToNGWithK_WithAB(PtP_PastePointCCD_Result_AxisP0)
+            Call GetPasteAxisCoord_JustCAD_JustInside_T_M(Mark1CCDPram_T, Mark2CCDPram_T, New PastePointWL(PastePointInWL.X, PastePointInWL.Y, PastePointWL_In.WL_A), RepairCoord_In_WL, CCDResultTP_M_In, BackSeeModle, Out_MathResult)
         End Sub
 
 
@@ -323,19 +323,19 @@ Partial Public Module Coord_T_Coord
                                        , ByRef PointInCCDTno_Deg As Coord_XYA)
 
             '转到Run状态坐标系
-            Dim PointInCCDTno As New Coord_XY
-            Dim PointDirInCCDTno As New Coord_XY
+            Dim PointInCCDT As New Coord_XY
+            Dim PointDirInCCDT As New Coord_XY
             ' The direction point goes through the same transforms as the point, so the angle
             ' computed at the end carries the rotation and scale of each frame.
-            GetY0M_To_T(PointY0_M, CurrentAxisCoord, PointInCCDTno)
-            GetY0M_To_T(PointDirY0_M, CurrentAxisCoord, PointDirInCCDTno)
+            GetY0M_To_T(PointY0_M, CurrentAxisCoord, PointInCCDT)
+            GetY0M_To_T(PointDirY0_M, CurrentAxisCoord, PointDirInCCDT)
 
             '转到tno坐标系
             Dim PointInCCDTno_Reserve As New Coord_XY '反转到坐标中心是XY  
             Dim PointDirInCCDTno_Reserve As New Coord_XY  '反转到坐标中心是XY  
 
-            PointInCCDTno_Reserve = ChangCoord_Tno_T.GetPoit_OKToNGWithK_WithoutAB(PointInCCDTno)
-            PointDirInCCDTno_Reserve = ChangCoord_Tno_T.GetPoit_OKToNGWithK_WithoutAB(PointDirInCCDTno)
+            PointInCCDTno_Reserve = ChangCoord_Tno_T.GetPoit_OKToNGWithK_WithoutAB(PointInCCDT)
+            PointDirInCCDTno_Reserve = ChangCoord_Tno_T.GetPoit_OKToNGWithK_WithoutAB(PointDirInCCDT)
 
             '转角度
             Call PointPoint_ToPointAngle(PointInCCDTno_Reserve, PointDirInCCDTno_Reserve, PointInCCDTno_Deg)

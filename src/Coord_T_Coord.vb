@@ -184,7 +184,7 @@ Partial Public Module Coord_T_Coord
             End If
         End Sub
         ''' <summary>
-        ''' On a missing point, the function returns the Coord_XY created at 163, not a centre.
+        ''' On a missing point, the function returns the empty Coord_XY it starts with, not a centre.
         ''' Points stay stored after the call, so a later call reuses them unless they are
         ''' overwritten.
         ''' </summary>
@@ -286,7 +286,7 @@ Partial Public Module Coord_T_Coord
         ''X0_LaserCenterInM_XY__AB_out ---输出结果
         Public Function RootLaser_EveryPoint(ByVal PointTableIn_T As Coord_XY, ByVal UpCcdCenterToCogPmaCenter As Coord_XY, ByVal LaserCenterToCogPmaCenter As Coord_XY, ByRef X0_LaserCenterInM_XY__AB_out As Coord_XY) As Boolean
             ' Any failure, including a Nothing output object, shows the message and returns False.
-            ' X is written before Y, so a failure at 247 leaves X already changed.
+            ' X is written before Y, so a failure in between leaves X already changed.
             Try
                 Dim CCD_ImageTu2toM_1 As Coord_XY = New Coord_XY
                 Dim Point6TuRotate_1 As New PtP_PastePointCCD(New Coord_XY(UpCcdCenterToCogPmaCenter.X, UpCcdCenterToCogPmaCenter.Y), New Coord_XYA(PointTableIn_T.X, PointTableIn_T.Y, 0))
@@ -521,7 +521,7 @@ Partial Public Module Coord_T_Coord
             Out_GetCvl_Axis_X = CCD_Bottle_Coord_M.X
             Out_BoLiaoStart_Y = CCD_Bottle_Coord_M.Y
 
-            ' CCD_Bottle_Coord_M.Y equals Out_BoLiaoStart_Y, set at 436, so the last two terms
+            ' CCD_Bottle_Coord_M.Y equals Out_BoLiaoStart_Y, set just above, so the last two terms
             ' cancel and the length is S2.Y - S1.Y.
             Out_BoLiao_Long = Point_S2_InFeederIs0.Y - Point_S1_InFeederIs0.Y + CCD_Bottle_Coord_M.Y - Out_BoLiaoStart_Y
 
@@ -530,7 +530,7 @@ Partial Public Module Coord_T_Coord
             Dim Point_M2_inM As New Coord_XY(Point_M2_InFeederIs0.X, Point_M2_InFeederIs0.Y + CCD_Bottle_Coord_M.Y)
             Dim CCDResultPram_TP_CvlM1 As CCDResultTP_WithAxisX = New CCDResultTP_WithAxisX(Point_M1_inM.X, Point_M1_inM.Y, HeadGerCvlAxisC_Angle_Deg, Out_GetCvl_Axis_X)
             ' Both calls are handed the same error flag and error text. What the caller sees after
-            ' return therefore also depends on the M2 call at 446.
+            ' return therefore also depends on the M2 call below.
             GetGotoCenterCoord(CCDResultPram_TP_CvlM1, Out_Is_TrigM_ResutlEorr, Out_EorrString, Out_TrigM1_Axis_X, Out_TrigM1_Axis_C)
 
             Dim CCDResultPram_TP_CvlM2 As CCDResultTP_WithAxisX = New CCDResultTP_WithAxisX(Point_M2_inM.X, Point_M2_inM.Y, HeadGerCvlAxisC_Angle_Deg, Out_GetCvl_Axis_X)

@@ -1,7 +1,7 @@
 Imports CalneRen
 Imports Cognex.VisionPro
 
-Public Class CognexPart1Tests
+Public Class CognexTests
 
     ''' <summary>A grey image w x h, black but for the given bright pixels.</summary>
     Private Shared Function GreyImage(w As Integer, h As Integer, ParamArray bright As Point()) As CogImage8Grey
