@@ -180,11 +180,11 @@ Public Module RepairCoordOffset
         ''' and 8 are picked.
         ''' </summary>
         Private Sub SelectModle(ModValue As Integer, ModResultValue As Integer)
-            For Each aaa As DataGridViewRow In DataGridViewRepair_Inside.Rows
-                If aaa.Cells("idx").Value Mod ModValue = ModResultValue Then
-                    aaa.Selected = True
+            For Each RowTemp As DataGridViewRow In DataGridViewRepair_Inside.Rows
+                If RowTemp.Cells("idx").Value Mod ModValue = ModResultValue Then
+                    RowTemp.Selected = True
                 Else
-                    aaa.Selected = False
+                    RowTemp.Selected = False
 
                 End If
             Next
@@ -207,8 +207,8 @@ Public Module RepairCoordOffset
                 Case SelectRowsType.All
                     DataGridViewRepair_Inside.SelectAll()
                 Case SelectRowsType.Invent
-                    For Each aaa As DataGridViewRow In DataGridViewRepair_Inside.Rows
-                        aaa.Selected = Not aaa.Selected
+                    For Each RowTemp As DataGridViewRow In DataGridViewRepair_Inside.Rows
+                        RowTemp.Selected = Not RowTemp.Selected
                     Next
                 Case SelectRowsType.NothingSelect
                     DataGridViewRepair_Inside.ClearSelection()
@@ -529,9 +529,7 @@ MCheckNextRow_LinShi:
                 ' Missing points are added with zero offsets and all flags off. The changes are
                 ' saved once at the end, and only if something was added.
                 For i As Integer = 1 To NeedRepairPointCounts
-                    Dim aaa As Boolean
-                    aaa = DB_Inside.IsCanFindThisRow("idx", i)
-                    If aaa = False Then
+                    If DB_Inside.IsCanFindThisRow("idx", i) = False Then
                         Dim Tr As DataRow = DB_Inside.ds.Tables(0).NewRow() '获取设置
                         Tr("dx") = "0"
                         Tr("dy") = "0"
@@ -545,9 +543,7 @@ MCheckNextRow_LinShi:
 
                     End If
 
-                    Dim bbb As Boolean
-                    bbb = IsCanFindThisRow(Table_LinShiBiao, "idx", i)
-                    If bbb = False Then
+                    If IsCanFindThisRow(Table_LinShiBiao, "idx", i) = False Then
                         Dim Tr As DataRow = Table_LinShiBiao.NewRow() '获取设置
                         Tr("idx") = i
                         Tr("临时不贴合") = False
@@ -701,9 +697,7 @@ MCheckNextRow_LinShi:
             RePairCoordResult(CurrentIndex).IsSetNotPaste = RowTemp("永久不贴").ToString
             RePairCoordResult(CurrentIndex).IsCheckRePaste = RowTemp("检测重贴").ToString
 
-            Dim bbb As Boolean
-            bbb = ReadOneCell_RepairCoordOffset(Table_LinShiBiao, "idx", CurrentIndex, "临时不贴合")
-            RePairCoordResult(CurrentIndex).IsSetNotPaste_LinShi = bbb
+            RePairCoordResult(CurrentIndex).IsSetNotPaste_LinShi = ReadOneCell_RepairCoordOffset(Table_LinShiBiao, "idx", CurrentIndex, "临时不贴合")
 
             ' Raised once per point after its memory slot is refreshed, carrying the database row.
             RaiseEvent WritOffsetToMemoryValue_FromDataGridView_EvryRowEvent_ed(RowTemp)

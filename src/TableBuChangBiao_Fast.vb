@@ -194,7 +194,7 @@ Public Class TableBuChangBiao_Fast
                 Y_NG_IsDToCheck = FirstRow_IsDToCheck("Y_NG")
                 Select Case DenChaShuLeiIs_Object
                     '================================================================================================================
-                    Case DenChaShuLeiIs.Pram_OK, DenChaShuLeiIs.Pram_OK
+                    Case DenChaShuLeiIs.Pram_OK
                         ' Within one row the Y value must not change.
                         If Y_ok_IsDSource <> Y_ok_IsDToCheck Then
                             MessageBox.Show("OK为等差数列，但起始行列（" & XX_RowNum & "，1） 对比行列（" & XX_RowNum & " ，" & EE & "），的OK_Y值不相等！" & vbLf & GetDB_Eorr())
@@ -208,7 +208,7 @@ Public Class TableBuChangBiao_Fast
                             Return False
                         End If
                         '================================================================================================================
-                    Case DenChaShuLeiIs.Pram_NG, DenChaShuLeiIs.Pram_NG
+                    Case DenChaShuLeiIs.Pram_NG
                         If Y_NG_IsDSource <> Y_NG_IsDToCheck Then
                             MessageBox.Show("NG为等差数列，但起始行列（" & XX_RowNum & "，1） 对比行列（" & XX_RowNum & " ，" & EE & "），的NG_Y值不相等！" & vbLf & GetDB_Eorr())
 
@@ -254,7 +254,7 @@ Public Class TableBuChangBiao_Fast
                 X_NG_IsDToCheck = FirstRow_IsDToCheck("X_NG")
                 Y_NG_IsDToCheck = FirstRow_IsDToCheck("Y_NG")
                 Select Case DenChaShuLeiIs_Object
-                    Case DenChaShuLeiIs.Pram_OK, DenChaShuLeiIs.Pram_OK
+                    Case DenChaShuLeiIs.Pram_OK
                         ' Within one column the X value must not change.
                         If X_ok_IsDSource <> X_ok_IsDToCheck Then
                             MessageBox.Show("OK为等差数列，但起始行列（1，" & YY_LeiNume & "） 对比行列（" & FF & " ，" & YY_LeiNume & "），的OK_X值不相等！" & vbLf & GetDB_Eorr())
@@ -267,7 +267,7 @@ Public Class TableBuChangBiao_Fast
                             Return False
                         End If
 
-                    Case DenChaShuLeiIs.Pram_NG, DenChaShuLeiIs.Pram_NG
+                    Case DenChaShuLeiIs.Pram_NG
                         If X_NG_IsDSource <> X_NG_IsDToCheck Then
                             MessageBox.Show("NG为等差数列，但起始行列（1，" & YY_LeiNume & "） 对比行列（" & FF & " ，" & YY_LeiNume & "），的NG_X值不相等！" & vbLf & GetDB_Eorr())
                             Return False

@@ -570,20 +570,19 @@ Public Module WeiTiaoModule
         ''' </summary>
         Public Sub BiggerRL(ByVal Distance_In As Double)
             '-----------------轮廓大小调整---------------
-            Dim Distance_Temp = Distance_In
             Select Case DrawType
                 Case DrawTypeEnum.CogCircle
-                    PositionCircle.Radius = PositionCircle.Radius + Distance_Temp
+                    PositionCircle.Radius = PositionCircle.Radius + Distance_In
                 Case DrawTypeEnum.CogRectangleAffine
-                    PositionRectangle.SideXLength = PositionRectangle.SideXLength + Distance_Temp
+                    PositionRectangle.SideXLength = PositionRectangle.SideXLength + Distance_In
                 Case DrawTypeEnum.LineSegment
                     ' For the line only a marker circle can be resized. The first selected one in
                     ' this order is changed.
                     Select Case True
                         Case PositionLineSegmentCircle1.Selected
-                            PositionLineSegmentCircle1.Radius = PositionLineSegmentCircle1.Radius + Distance_Temp
+                            PositionLineSegmentCircle1.Radius = PositionLineSegmentCircle1.Radius + Distance_In
                         Case PositionLineSegmentCircle2.Selected
-                            PositionLineSegmentCircle2.Radius = PositionLineSegmentCircle2.Radius + Distance_Temp
+                            PositionLineSegmentCircle2.Radius = PositionLineSegmentCircle2.Radius + Distance_In
                         Case Else
                             MessageBox.Show("要选择其中一个圆形才可以放大 缩小！")
                     End Select
@@ -593,18 +592,17 @@ Public Module WeiTiaoModule
         End Sub
         Public Sub BiggerUD(ByVal Distance_In As Double)
             '-----------------轮廓大小调整---------------
-            Dim Distance_Temp = Distance_In
             Select Case DrawType
                 Case DrawTypeEnum.CogCircle
-                    PositionCircle.Radius = PositionCircle.Radius + Distance_Temp
+                    PositionCircle.Radius = PositionCircle.Radius + Distance_In
                 Case DrawTypeEnum.CogRectangleAffine
-                    PositionRectangle.SideYLength = PositionRectangle.SideYLength + Distance_Temp
+                    PositionRectangle.SideYLength = PositionRectangle.SideYLength + Distance_In
                 Case DrawTypeEnum.LineSegment
                     Select Case True
                         Case PositionLineSegmentCircle1.Selected
-                            PositionLineSegmentCircle1.Radius = PositionLineSegmentCircle1.Radius + Distance_Temp
+                            PositionLineSegmentCircle1.Radius = PositionLineSegmentCircle1.Radius + Distance_In
                         Case PositionLineSegmentCircle2.Selected
-                            PositionLineSegmentCircle2.Radius = PositionLineSegmentCircle2.Radius + Distance_Temp
+                            PositionLineSegmentCircle2.Radius = PositionLineSegmentCircle2.Radius + Distance_In
                         Case Else
                             MessageBox.Show("要选择其中一个圆形才可以放大 缩小！")
                     End Select
