@@ -121,9 +121,9 @@ Public Class AffineTransformImage
             If DisplaysObject IsNot Nothing Then
 
                 '添加显示的图形
-                Dim intdex As Integer
-                intdex = DisplaysObject.InteractiveGraphics.FindItem("AffineTransformPMA_Image", CogDisplayZOrderConstants.Front)
-                If intdex <> -1 Then
+                Dim index As Integer
+                index = DisplaysObject.InteractiveGraphics.FindItem("AffineTransformPMA_Image", CogDisplayZOrderConstants.Front)
+                If index <> -1 Then
                     DisplaysObject.InteractiveGraphics.Remove("AffineTransformPMA_Image")
                 End If
                 DisplaysObject.InteractiveGraphics.Add(mCogAffineTransformTool.Region, "AffineTransformPMA_Image", True)

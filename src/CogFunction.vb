@@ -20,9 +20,8 @@ Public Module CogFunction
         ' reports failure in a message box and returns Nothing instead of throwing, so callers
         ' must test the result for Nothing.
         If Dir(VppCogJobManagerPathDir) = "" Then
-            Dim PathTemp = VppCogJobManagerPathDir
             Dim ErrNow As New System.Text.StringBuilder
-            ErrNow.Append("视觉文件VPP的如下路径不正确：").Append("<<<<-:").Append(PathTemp).Append("->>>>>").Append(System.Environment.NewLine).Append(System.Environment.NewLine)
+            ErrNow.Append("视觉文件VPP的如下路径不正确：").Append("<<<<-:").Append(VppCogJobManagerPathDir).Append("->>>>>").Append(System.Environment.NewLine).Append(System.Environment.NewLine)
             ErrNow.Append("请查看是否将VPP文件放在这中路径下...").Append("《 本次初始化视觉失败！！！》.......")
             System.Windows.Forms.MessageBox.Show(ErrNow.ToString, "路径不对提示：（lorlero） ")
             Return Nothing
@@ -54,9 +53,8 @@ Public Module CogFunction
     ''' <param name="CogJob_Path_VPP">这是VPP的文件在系统中的路径</param>
     Public Function HC_Cog_CreateCogJob_From_VPP(ByVal CogJob_Path_VPP As String) As Cognex.VisionPro.QuickBuild.CogJob
         If Dir(CogJob_Path_VPP) = "" Then
-            Dim PathTemp = CogJob_Path_VPP
             Dim ErrNow As New System.Text.StringBuilder
-            ErrNow.Append("CogJob_VPP视觉文件VPP的如下路径不正确：").Append("<<<<-:").Append(PathTemp).Append("->>>>>").Append(System.Environment.NewLine).Append(System.Environment.NewLine)
+            ErrNow.Append("CogJob_VPP视觉文件VPP的如下路径不正确：").Append("<<<<-:").Append(CogJob_Path_VPP).Append("->>>>>").Append(System.Environment.NewLine).Append(System.Environment.NewLine)
             ErrNow.Append("请查看是否将VPP文件放在这中路径下...").Append("《 本次初始化视觉失败！！！》.......")
             System.Windows.Forms.MessageBox.Show(ErrNow.ToString, "路径不对提示：（lorlero） ")
             Return Nothing
@@ -79,9 +77,8 @@ Public Module CogFunction
     ''' <param name="CogJob_Path_VPP">这是VPP文件在系统中的路径，是CogJob的VPP文件</param>
     Public Function HC_Cog_CreateToolGroup_From_VPP_CogJob(ByVal CogJob_Path_VPP As String) As Cognex.VisionPro.ToolGroup.CogToolGroup
         If Dir(CogJob_Path_VPP) = "" Then
-            Dim PathTemp = CogJob_Path_VPP
             Dim ErrNow As New System.Text.StringBuilder
-            ErrNow.Append("CogJob_VPP视觉文件VPP的如下路径不正确：").Append("<<<<-:").Append(PathTemp).Append("->>>>>").Append(System.Environment.NewLine).Append(System.Environment.NewLine)
+            ErrNow.Append("CogJob_VPP视觉文件VPP的如下路径不正确：").Append("<<<<-:").Append(CogJob_Path_VPP).Append("->>>>>").Append(System.Environment.NewLine).Append(System.Environment.NewLine)
             ErrNow.Append("请查看是否将VPP文件放在这中路径下...").Append("《 本次初始化视觉失败！！！》.......")
             System.Windows.Forms.MessageBox.Show(ErrNow.ToString, "路径不对提示：（lorlero） ")
             Return Nothing
@@ -108,9 +105,8 @@ Public Module CogFunction
     ''' <param name="ToolGroup_Path_VPP">这是VPP文件在系统中的路径</param>
     Public Function HC_Cog_CreateToolGroup_From_VPP_ToolGroup(ByVal ToolGroup_Path_VPP As String) As Cognex.VisionPro.ToolGroup.CogToolGroup
         If Dir(ToolGroup_Path_VPP) = "" Then
-            Dim PathTemp = ToolGroup_Path_VPP
             Dim ErrNow As New System.Text.StringBuilder
-            ErrNow.Append("视觉文件VPP的如下路径不正确：").Append("<<<<-:").Append(PathTemp).Append("->>>>>").Append(System.Environment.NewLine).Append(System.Environment.NewLine)
+            ErrNow.Append("视觉文件VPP的如下路径不正确：").Append("<<<<-:").Append(ToolGroup_Path_VPP).Append("->>>>>").Append(System.Environment.NewLine).Append(System.Environment.NewLine)
             ErrNow.Append("请查看是否将VPP文件放在这中路径下...").Append("《 本次初始化视觉失败！！！》.......")
             System.Windows.Forms.MessageBox.Show(ErrNow.ToString, "路径不对提示：（lorlero） ")
             Return Nothing
@@ -349,9 +345,8 @@ Public Module CogFunction
     ''' <param name="ICogTool_Path_VPP">VPP文件所在的路径，只能是VPP和CogToolGroup的VPP文件</param>
     Public Function HC_Cog_CreateICogTool_From_VPP(ByVal ICogTool_Path_VPP As String) As Cognex.VisionPro.ICogTool
         If Dir(ICogTool_Path_VPP) = "" Then
-            Dim PathTemp = ICogTool_Path_VPP
             Dim ErrNow As New System.Text.StringBuilder
-            ErrNow.Append("工具的VPP的文件如下路径不正确：").Append("<<<<-:").Append(PathTemp).Append("->>>>>").Append(System.Environment.NewLine).Append(System.Environment.NewLine)
+            ErrNow.Append("工具的VPP的文件如下路径不正确：").Append("<<<<-:").Append(ICogTool_Path_VPP).Append("->>>>>").Append(System.Environment.NewLine).Append(System.Environment.NewLine)
             ErrNow.Append("请查看是否将这个VPP文件放在这中路径下...").Append("《 本次初始化视觉失败！！！》.......")
             System.Windows.Forms.MessageBox.Show(ErrNow.ToString, "路径不对提示：（lorlero） ")
             Return Nothing
@@ -554,18 +549,18 @@ Public Module CogFunction
             ' The spaces are swapped compared with the zoom and pan subs, so image pixel corners
             ' are mapped into "." space.
             TempTransform_1 = CType(CogDisplayToShowBigger_in.GetTransform(".", "#"), CogTransform2DLinear)
-            Dim orign_coords_shouj, width_coords_sho_shouj, height_coords_shouj As New Coord_T_Coord.Coord_XY
+            Dim orign_coords_shouj, width_coords_shouj, height_coords_shouj As New Coord_T_Coord.Coord_XY
             '求出原图的点在显示图片上的，实际的坐标
             '原点
             TempTransform_1.MapPoint(0, 0, orign_coords_shouj.X, orign_coords_shouj.Y)
             '下一点
-            TempTransform_1.MapPoint(CogDisplayToShowBigger_in.Image.Width, 0, width_coords_sho_shouj.X, width_coords_sho_shouj.Y)
+            TempTransform_1.MapPoint(CogDisplayToShowBigger_in.Image.Width, 0, width_coords_shouj.X, width_coords_shouj.Y)
             TempTransform_1.MapPoint(0, CogDisplayToShowBigger_in.Image.Height, height_coords_shouj.X, height_coords_shouj.Y)
 
             ' X is taken along the top edge, from the origin to (Width, 0), and Y along the left
             ' edge, from the origin to (0, Height). Both come from mapped points, so they follow
             ' the calibration of "." space rather than the pixel count.
-            PicSize_MM_Out.X = Coord_T_Coord.Coord_XY.GetLongOfTwoPoint(orign_coords_shouj, width_coords_sho_shouj) '求出距离差
+            PicSize_MM_Out.X = Coord_T_Coord.Coord_XY.GetLongOfTwoPoint(orign_coords_shouj, width_coords_shouj) '求出距离差
             PicSize_MM_Out.Y = Coord_T_Coord.Coord_XY.GetLongOfTwoPoint(orign_coords_shouj, height_coords_shouj)
         End If
     End Sub
@@ -628,9 +623,8 @@ Public Module CogFunction
         ''' <param name="Fifo_VPP_Path">这是对象的VPP文件</param>
         Public Sub New(ByVal Fifo_VPP_Path As String)
             If Dir(Fifo_VPP_Path) = "" Then
-                Dim PathTemp = Fifo_VPP_Path
                 Dim ErrNow As New System.Text.StringBuilder
-                ErrNow.Append("CogAcqFifo的VPP文件的如下路径不正确：").Append("<<<<-:").Append(PathTemp).Append("->>>>>").Append(System.Environment.NewLine).Append(System.Environment.NewLine)
+                ErrNow.Append("CogAcqFifo的VPP文件的如下路径不正确：").Append("<<<<-:").Append(Fifo_VPP_Path).Append("->>>>>").Append(System.Environment.NewLine).Append(System.Environment.NewLine)
                 ErrNow.Append("请查看是否将VPP文件放在这中路径下...").Append("《 相机初始化视觉失败！！！》.......")
                 System.Windows.Forms.MessageBox.Show(ErrNow.ToString, "路径不对提示：（lorlero） ")
                 ' Application.Exit only asks the message loops to close and then returns, so the

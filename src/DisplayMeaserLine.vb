@@ -122,8 +122,6 @@ Public Class DisplayMeaserLine
                                 CogDisplayF2.InteractiveGraphics.Add(LineStaticBackSeeTrigB, "LineStaticBackSeeTrigB", True)
                             End If
                         Catch ex As Exception
-
-                            Dim errorVB As Short = 9
                         End Try
                         ' The lengths are read after fitting with the current display scaling, so
                         ' the new size depends on that scaling.

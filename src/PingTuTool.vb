@@ -31,9 +31,7 @@ Public Class PingTuTool
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function GetPicCount() As Integer
-        Dim Count As Integer
-        Count = ImageAll.Count
-        Return Count
+        Return ImageAll.Count
     End Function
 
     ''' <summary>
@@ -105,12 +103,12 @@ Public Class PingTuTool
             Dim ImageM As CogImage8Grey
             ImageM = CopyRegionTool.OutputImage
 
-            Dim CogImage11 As CogImage8Grey = CogOneImageFlipRotate_Hc_Object.GetFlipRotateImage(ImageM, OperationInPixelSpace, "")
+            Dim FlipRotatedImage As CogImage8Grey = CogOneImageFlipRotate_Hc_Object.GetFlipRotateImage(ImageM, OperationInPixelSpace, "")
             ' SaveBmpToFile saves this last stitched result; the one before it is released.
             If Not SaveBmp Is Nothing Then SaveBmp.Dispose()
-            SaveBmp = CogImage11.ToBitmap
+            SaveBmp = FlipRotatedImage.ToBitmap
 
-            Return CogImage11
+            Return FlipRotatedImage
         Else
 
             MessageBox.Show("无图片，无法拼图！")
