@@ -249,19 +249,19 @@ Public Class Form3PointToRect
                             Me.CogLineSegment_P2P3.EndX = mouseX
                             Me.CogLineSegment_P2P3.EndY = mouseY
 
+                            Dim Point3_Add As New Coord_T_Coord.Coord_XY
                             Dim Point4_Add As New Coord_T_Coord.Coord_XY
-                            Dim Point5_Add As New Coord_T_Coord.Coord_XY
                             ' The cursor sets only how far the far side lies. Get_P4 puts the
                             ' third corner on the perpendicular to P1P2 at P2, at three times the
                             ' P2-to-cursor distance. Example: P1(0,0), P2(10,0), cursor (10,2)
                             ' gives about (10,6), a 10 by 6 rectangle.
-                            Get_P4(Me.PointAdd1, Me.PointAdd2, Me.CogLineSegment_P2P3, Point4_Add, Point5_Add)
+                            Get_P4(Me.PointAdd1, Me.PointAdd2, Me.CogLineSegment_P2P3, Point3_Add, Point4_Add)
                             Dim RectCenter_AngleDegP3_To_P2_Add As New Coord_T_Coord.Coord_XYA
                             Dim RectSize_Add As New Coord_T_Coord.Coord_XY
                             Dim Point4_AddView As New Coord_T_Coord.Coord_XY
                             Dim IsRunOK_Add As Boolean
                             Dim EorrStri_Add As String = ""
-                            GetRcetPram(Me.PointAdd1, Me.PointAdd2, Point4_Add, RectCenter_AngleDegP3_To_P2_Add, RectSize_Add, Point4_AddView, IsRunOK_Add, EorrStri_Add)
+                            GetRcetPram(Me.PointAdd1, Me.PointAdd2, Point3_Add, RectCenter_AngleDegP3_To_P2_Add, RectSize_Add, Point4_AddView, IsRunOK_Add, EorrStri_Add)
                             ' Coinciding points give no rectangle, so the preview is hidden and
                             ' confirming will not report one.
                             If IsRunOK_Add = False Then
@@ -297,17 +297,17 @@ Public Class Form3PointToRect
                                 Me.CogRectangleAffine_Object.Visible = False
                                 Return
                             End If
-                            Dim Add_1_0_25 As Double = 0.7 '长度增加比例
+                            Dim LengthAddRatio As Double = 0.7 '长度增加比例
                             '计算中心坐标
                             Dim XY_ofP1P2 As New Coord_T_Coord.Coord_XYA  '以1,2向3画的矩形像素的中心  角度X正为0度，逆时针负
-                            Dim GetP1P2P3P4_Coord_T_AngleCalss_VPPMAlign2GetLine As New GetP1P2P3P4_FromLine
+                            Dim GetP1P2P3P4_Object As New GetP1P2P3P4_FromLine
                             ' Here the width is 0.7 times the P2-to-cursor distance. Example: P1P2
                             ' = 100 and P2-cursor = 20 give sides 100.01 by 14.01. The 0.01 keeps
                             ' both sides non-zero.
-                            GetP1P2P3P4_Coord_T_AngleCalss_VPPMAlign2GetLine.GetLine_RegionPoins(Me.PointAdd1, Me.PointAdd2, Me.CogLineSegment_P2P3.Length * Add_1_0_25, XY_ofP1P2)
+                            GetP1P2P3P4_Object.GetLine_RegionPoins(Me.PointAdd1, Me.PointAdd2, Me.CogLineSegment_P2P3.Length * LengthAddRatio, XY_ofP1P2)
                             Me.CogRectangleAffine_Object.CenterX = XY_ofP1P2.X
                             Me.CogRectangleAffine_Object.CenterY = XY_ofP1P2.Y
-                            Dim XY_oflengWid As New Coord_T_Coord.Coord_XY(Me.CogLineSegment_P1P2.Length + 0.01, Me.CogLineSegment_P2P3.Length * Add_1_0_25 + 0.01)
+                            Dim XY_oflengWid As New Coord_T_Coord.Coord_XY(Me.CogLineSegment_P1P2.Length + 0.01, Me.CogLineSegment_P2P3.Length * LengthAddRatio + 0.01)
                             Me.CogRectangleAffine_Object.SideXLength = XY_oflengWid.X
                             Me.CogRectangleAffine_Object.SideYLength = XY_oflengWid.Y
                             Me.CogRectangleAffine_Object.Rotation = XY_ofP1P2.GetReg_FromCurrentDeg
@@ -357,7 +357,6 @@ Public Class Form3PointToRect
                             Me.CogLineSegment_P1P2.EndX = mouseX
                             Me.CogLineSegment_P1P2.EndY = mouseY
 
-                            Dim Point_center As New Coord_T_Coord.Coord_XY(mouseX, mouseY)
                             ' In this mode the first click is the centre and the cursor distance
                             ' is the radius. The radius is held at 0.1 or more so the circle never
                             ' has zero radius.
@@ -495,7 +494,7 @@ Public Class Form3PointToRect
         F = Point3_in.X * Point3_in.X + Point3_in.Y * Point3_in.Y - Point2_in.X * Point2_in.X - Point2_in.Y * Point2_in.Y
         ' Only an exact zero determinant is rejected, so nearly collinear points give a very large
         ' radius. Example: (0,0), (2,0), (0,2) give det −16, centre (1,1), radius √2.
-        If (B * D - E * A = 0) Or (B * D - E * A = 0) Then
+        If B * D - E * A = 0 Then
             IsRunOk = False
             EorrMSG = "3个点共线 或重合"
             Return

@@ -163,16 +163,14 @@ Public Class PicGetForm
     End Sub
     Private Sub Draw()
         Try
-            Dim Pic_About As New Point
             Pb.Refresh()
-            Dim SizeX_, SizeY_, PicX_, PixY_ As Integer
+            Dim SizeX_, SizeY_, PicX_, PicY_ As Integer
             ' The capture is shrunk by the outline pen width; for example, a 200x120 outline with
             ' ShowWidth 4 gives a 196x116 bitmap copied from one pixel inside its corner.
             SizeX_ = _RcDraw.Width - ShowWidth
             SizeY_ = _RcDraw.Height - ShowWidth
             PicX_ = _RcDraw.X
-            PixY_ = _RcDraw.Y
-            Dim Point_Frm_Size As New Point(SizeX_, SizeY_)
+            PicY_ = _RcDraw.Y
             ' A width or height of zero or less makes the Bitmap constructor throw, for example
             ' after a click with no drag. The empty Catch then leaves Bitmap_memory unchanged.
             Bitmap_memory = New Bitmap(SizeX_, SizeY_)
@@ -180,7 +178,7 @@ Public Class PicGetForm
                 ' Pb shows the snapshot unscaled from its corner, so Pb client coordinates are
                 ' snapshot pixels. Copying from the snapshot, not the screen, leaves out the
                 ' outline that Refresh paints over the edge of the area.
-                gg.DrawImage(Pb.Image, New Rectangle(0, 0, SizeX_, SizeY_), New Rectangle(PicX_ + 1, PixY_ + 1, SizeX_, SizeY_), GraphicsUnit.Pixel)
+                gg.DrawImage(Pb.Image, New Rectangle(0, 0, SizeX_, SizeY_), New Rectangle(PicX_ + 1, PicY_ + 1, SizeX_, SizeY_), GraphicsUnit.Pixel)
             End Using
 
         Catch ex As Exception
