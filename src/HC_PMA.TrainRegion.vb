@@ -7,7 +7,7 @@ Imports Cognex.VisionPro.ImageProcessing
 Imports Cognex.VisionPro.PMAlign
 Imports Cognex.VisionPro.Caliper
 Imports FXPLC.D_DoubleString
-Imports OtherFunction
+Imports CalneRen.OtherFunction
 Partial Public Class HC_PMA
     Inherits System.Windows.Forms.UserControl
 

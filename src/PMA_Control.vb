@@ -1,5 +1,5 @@
 Imports FXPLC.D_DoubleString
-Imports OtherFunction.PMAResultsInverseModle
+Imports CalneRen.OtherFunction.PMAResultsInverseModle
 Imports System.Windows.Forms
 Imports Cognex.VisionPro
 Imports Cognex.VisionPro.PMAlign

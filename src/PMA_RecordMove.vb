@@ -1,7 +1,7 @@
 Imports Cognex.VisionPro
 Imports Cognex.VisionPro.PMAlign
 Imports Cognex.VisionPro.CalibFix
-Imports OtherFunction
+Imports CalneRen.OtherFunction
 Imports System.Drawing
 Imports FXPLC.D_DoubleString
 ''' <summary>

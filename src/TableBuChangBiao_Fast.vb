@@ -3,7 +3,7 @@ Imports FXPLC.A_04_数据库_Access_DB连接类
 Imports FXPLC.A_04_数据库_DB_Base连接类
 Imports Cognex.VisionPro.CalibFix
 Imports Cognex.VisionPro
-Imports Coord_T_Coord
+Imports CalneRen.Coord_T_Coord
 Imports System.Math
 
 ''' <summary>
